@@ -1,0 +1,155 @@
+using System;
+
+namespace SyreLix
+{
+    /// <summary>
+    /// Wraps the stepper motor registers; each control method writes one command code to
+    /// MotorControl.
+    /// </summary>
+    class QSBMotorControl : IMotorControl
+    {
+        private QSB mQSB;
+
+        public QSBMotorControl(QSB qsb)
+        {
+            mQSB = qsb;
+        }
+
+        #region IMotorControl Members
+
+        EventHandler MotorStatusChange;
+
+        public event EventHandler OnMotorStatusChange
+        {
+            add
+            {
+                MotorStatusChange += value;
+                // Every add attaches another device handler, so with n subscribers each event
+                // reaches them n times.
+                mQSB.OnRegisterValueChanged += new RegisterChangeEventHandler(mQSB_OnRegisterValueChanged);
+            }
+            remove
+            {
+                MotorStatusChange -= value;
+                mQSB.OnRegisterValueChanged -= new RegisterChangeEventHandler(mQSB_OnRegisterValueChanged);
+            }
+        }
+
+        void mQSB_OnRegisterValueChanged(object sender, RegisterChangeEventArgs args)
+        {
+            // Only MotorStatus register changes are forwarded, with this object as sender.
+            if (MotorStatusChange != null && args.Register == (byte)QSB.Register.MotorStatus)
+                MotorStatusChange(this, args);
+        }
+
+        public int GetStepsToMove()
+        {
+            return (int)mQSB.ReadRegister(QSB.Register.StepsToMove);
+        }
+
+        public void SetStepsToMove(int stepsToMove)
+        {
+            // Negative step counts are sent as their two's complement bits.
+            mQSB.WriteRegister(QSB.Register.StepsToMove, (UInt32)stepsToMove);
+        }
+
+        public UInt32 GetAcceleration()
+        {
+            return mQSB.ReadRegister(QSB.Register.Acceleration);
+        }
+
+        public int GetAcceleration_vb()
+        {
+            return (int)mQSB.ReadRegister(QSB.Register.Acceleration);
+        }
+
+        public void SetAcceleration(UInt32 acceleration)
+        {
+            mQSB.WriteRegister(QSB.Register.Acceleration, acceleration);
+        }
+
+        public void SetAcceleration_vb(int acceleration)
+        {
+            mQSB.WriteRegister(QSB.Register.Acceleration, (uint)acceleration);
+        }
+
+        public UInt32 GetStepRate()
+        {
+            return mQSB.ReadRegister(QSB.Register.StepRate);
+        }
+
+        public int GetStepRate_vb()
+        {
+            return (int)mQSB.ReadRegister(QSB.Register.StepRate);
+        }
+
+        public void SetStepRate(UInt32 stepRate)
+        {
+            mQSB.WriteRegister(QSB.Register.StepRate, stepRate);
+        }
+
+        public void SetStepRate_vb(int stepRate)
+        {
+            mQSB.WriteRegister(QSB.Register.StepRate, (uint)stepRate);
+        }
+
+        public int GetJogRate()
+        {
+            // Negative jog rates read back through the unchecked cast as the same signed value.
+            return (int)mQSB.ReadRegister(QSB.Register.JogRate);
+        }
+
+        public void SetJogRate(int jogRate)
+        {
+            // Casting a negative int to UInt64 sign-extends, and adding 2^32 wraps back to the
+            // 32-bit two's complement; example: -5 becomes 0xFFFFFFFB.
+            UInt64 sval = (UInt64)jogRate;
+            UInt64 neg = (UInt64)UInt32.MaxValue;
+            ++neg;
+            UInt32 val = (jogRate < 0) ? (UInt32)(neg + sval) : (UInt32)sval;
+            mQSB.WriteRegister(QSB.Register.JogRate, val);
+        }
+
+        public MotorStatus GetMotorStatus(bool stream)
+        {
+            // Streaming waits for a streamed value; otherwise the register is read once.
+            if (stream)
+                return (MotorStatus)mQSB.StreamRegister(QSB.StreamableRegister.MotorStatus);
+
+            return (MotorStatus)mQSB.ReadRegister(QSB.Register.MotorStatus);
+        }
+
+        public void Move()
+        {
+            // Command codes: 0x04 stop, 0x05 halt, 0x06 pause, 0x07 resume, 0x08 move, 0x09 jog.
+            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x08);
+        }
+
+        public void Stop()
+        {
+            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x04);
+        }
+
+        public void Pause()
+        {
+            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x06);
+        }
+
+        public void Resume()
+        {
+            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x07);
+        }
+
+        public void Halt()
+        {
+            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x05);
+        }
+
+        public void Jog()
+        {
+            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x09);
+        }
+
+        #endregion
+    }
+}
