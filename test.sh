@@ -1,0 +1,43 @@
+#!/usr/bin/env bash
+# Builds every part that compiles, then runs the tests under Mono and Xvfb.
+# Ends with one line "N passed, N failed" summed from the xunit runner's XML.
+set -euo pipefail
+cd "$(dirname "$0")"
+
+# Parts in the build; each test project builds the parts it references.
+PROJECTS="
+008_COMHelper/COMHelper.csproj
+009_QSBCommandLine/QSBCommandLine.csproj
+tests/Programs.Tests/Programs.Tests.csproj
+"
+TESTS="
+tests/Programs.Tests/bin/Debug/net48/Programs.Tests.dll
+"
+
+if [ -f stubs/serialshim/serialshim.c ]; then
+	gcc -shared -fPIC -O2 -o stubs/serialshim/libserialshim.so stubs/serialshim/serialshim.c -ldl
+fi
+for p in $PROJECTS; do
+	dotnet build "$p" -nologo -v quiet -clp:NoSummary
+done
+
+RUNNER=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe
+mkdir -p TestResults
+status=0
+shim="$PWD/stubs/serialshim/libserialshim.so"
+[ -f "$shim" ] || shim=
+for t in $TESTS; do
+	xml="TestResults/$(basename "$t" .dll).xml"
+	rm -f "$xml"
+	LD_PRELOAD="$shim" MONO_IOMAP=all \
+		timeout 900 xvfb-run -a mono "$RUNNER" "$t" -noshadow -xml "$xml" || status=1
+done
+python3 - <<'PY'
+import glob, xml.etree.ElementTree as ET
+p = f = s = 0
+for x in glob.glob("TestResults/*.xml"):
+    for a in ET.parse(x).getroot().iter("assembly"):
+        p += int(a.get("passed", 0)); f += int(a.get("failed", 0)); s += int(a.get("skipped", 0))
+print(f"{p} passed, {f} failed, {s} skipped")
+PY
+exit $status

@@ -1,0 +1,27 @@
+using System;
+using System.IO;
+using System.Reflection;
+using Xunit;
+
+public class QSBCommandLineSyntaxTests
+{
+	static string RunMain(params string[] args)
+	{
+		MethodInfo main = Assembly.Load("QSBCommandLine").GetType("QSBCommandLine.Program")
+			.GetMethod("Main", BindingFlags.Static | BindingFlags.NonPublic | BindingFlags.Public);
+		TextWriter saved = Console.Out;
+		var output = new StringWriter();
+		Console.SetOut(output);
+		try { main.Invoke(null, new object[] { args }); }
+		finally { Console.SetOut(saved); }
+		return output.ToString();
+	}
+
+	[Theory]
+	[InlineData()]
+	[InlineData("/?")]
+	public void PrintsOnlyTheSyntaxLineWithoutAPort(params string[] args)
+	{
+		Assert.Equal("Syntax: QSBCommandLine COMx" + Environment.NewLine, RunMain(args));
+	}
+}
