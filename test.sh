@@ -4,22 +4,17 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 
-# Parts in the build; each test project builds the parts it references.
-PROJECTS="
-008_COMHelper/COMHelper.csproj
-009_QSBCommandLine/QSBCommandLine.csproj
-tests/Programs.Tests/Programs.Tests.csproj
-"
+# Test assemblies; SyreLix.sln builds every part.
 TESTS="
 tests/Programs.Tests/bin/Debug/net48/Programs.Tests.dll
+tests/SyreLix.Tests/bin/Debug/net48/SyreLix.Tests.exe
+tests/VbPrograms.Tests/bin/Debug/net48/VbPrograms.Tests.dll
 "
 
 if [ -f stubs/serialshim/serialshim.c ]; then
 	gcc -shared -fPIC -O2 -o stubs/serialshim/libserialshim.so stubs/serialshim/serialshim.c -ldl
 fi
-for p in $PROJECTS; do
-	dotnet build "$p" -nologo -v quiet -clp:NoSummary
-done
+dotnet build SyreLix.sln -nologo -v quiet -clp:NoSummary
 
 RUNNER=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe
 mkdir -p TestResults

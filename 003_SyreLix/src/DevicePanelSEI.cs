@@ -134,6 +134,9 @@ namespace SyreLix
 
             //load any settings
             LoadSettings();
+
+            //show the queued log lines from now on
+            RefreshTimer.Enabled = true;
         }
 
         /// <summary>

@@ -11,10 +11,44 @@ using SyreLix;
 namespace SyreLix
 {
 	/// <summary>
+	/// How a value reaches the panel: not at all, by polling or streamed by the device.
+	/// </summary>
+	public enum UpdateMethod
+	{
+		Disabled,
+		Poll,
+		Stream
+	}
+
+	/// <summary>
 	///	Settings class that is created for serialization purposes.
 	/// </summary>
-	class DevicePanelSettingsQSB : DevicePanelSettingsBase
+	public class DevicePanelSettingsQSB : DevicePanelSettingsBase
 	{
+		// Defaults are the designer's values (the output interval DEFAULT_STREAMING_INTERVAL), inside
+		// the ranges of the controls they fill.
+		public DialDisplayMode DialDisplayMode { get; set; } = DialDisplayMode.Count;
+		public uint DialMaxValue { get; set; }
+		public UpdateMethod EncoderCountUpdateMethod { get; set; } = UpdateMethod.Stream;
+		public UpdateMethod EncoderStatusUpdateMethod { get; set; } = UpdateMethod.Stream;
+		public UpdateMethod DigitalIOUpdateMethod { get; set; } = UpdateMethod.Stream;
+		public uint MotorAcceleration { get; set; } = 64;
+		public uint MotorStepRate { get; set; } = 100;
+		public int MotorStepsToMove { get; set; }
+		public int MotorJogRate { get; set; }
+		public bool OptionJogMode { get; set; }
+		public string LogFileName { get; set; }
+		public uint SamplesToCollect { get; set; } = 100;
+		public uint OutputIntervalRate { get; set; } = 65;
+		public uint EncoderCountThreshold { get; set; } = 1;
+		public uint InputBufferSize { get; set; } = 50000;
+		public bool ShowDial { get; set; } = true;
+		public bool ShowIO { get; set; } = true;
+		public bool ShowConfiguration { get; set; } = true;
+		public bool OverwriteLogFile { get; set; } = true;
+		public uint PollRateInterval { get; set; } = 100;
+		public uint RefreshDisplayInterval { get; set; } = 20;
+
 		/// <summary>
 		/// Reads the settings file chosen for this device by GetSettingsFileName, so each device
 		/// keeps its own saved panel state.

@@ -7,8 +7,6 @@ using System.Windows.Forms;
 
 namespace SyreLix
 {
-	[ComVisible(false)]
-	[ClassInterface(ClassInterfaceType.AutoDual)]
 	public partial class DevicePanelQSB : SyreLix.DevicePanel
 	{
 		#region Event Handlers
@@ -625,8 +623,8 @@ namespace SyreLix
 					try
 					{
 						mUpdating++;
-						// The value is inverted: a checked Invert B passes false to SetDirection.
-						mEncoder.SetDirection(!chkInvertB.Checked);
+						// Invert B is bit 8 of CounterMode1, which SetDirection sets for Forwards.
+						mEncoder.SetDirection(chkInvertB.Checked ? EncoderDirection.Forwards : EncoderDirection.Backwards);
 					}
 					catch (System.Exception ex)
 					{

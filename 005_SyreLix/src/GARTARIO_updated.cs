@@ -1147,7 +1147,7 @@ namespace SyreLix
         /// <returns>
         /// The CounterMode
         /// </returns>
-        public CounterMode GetCounterMode()
+        public SyreLix.CounterMode GetCounterMode()
         {
             return mEncoder[0].GetCounterMode();
         }
@@ -1158,7 +1158,7 @@ namespace SyreLix
         /// <param name="mode">
         /// The CounterMode
         /// </param>        
-        public void SetCounterMode(CounterMode mode)
+        public void SetCounterMode(SyreLix.CounterMode mode)
         {
             mEncoder[0].SetCounterMode(mode);
         }

@@ -1237,7 +1237,7 @@ namespace SyreLix {
       //assembly until it has been assigned one and because the executable directory
       //may not have this end library either.
       string path = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location);
-      Assembly assembly = Assembly.LoadFile(path + "\\GALRAVEL.dll");
+      Assembly assembly = Assembly.LoadFrom(Path.Combine(path, "GALRAVEL.dll"));
 
       //We can do this now because we know the name of the device.
       string deviceName = "SyreLix." + product.Replace("-", "_").Trim();
@@ -1663,6 +1663,24 @@ namespace SyreLix {
       get { return this; }
     }
     #endregion
+
+    /// <summary>
+    /// The encoders, digital I/O and motor control of the model; null where it has none.
+    /// </summary>
+    public virtual IEncoder[] Encoder
+    {
+      get { return null; }
+    }
+
+    public virtual IDigitalIO DigitalIO
+    {
+      get { return null; }
+    }
+
+    public virtual IMotorControl MotorControl
+    {
+      get { return null; }
+    }
  
     #region Start of methods that mimic the QSB's API
     public const float TIMESTAMP_INTERVAL_IN_MINUTES = 32.55208e-6f;
@@ -1704,7 +1722,8 @@ namespace SyreLix {
       lineFeed = 0x0001, // If set, send line feed (recommended)
       carriageReturn = 0x0002, // If set, send carriage return (optional between ASCII data packets)
       timeStamp = 0x0004,
-      spaceBetweenFields = 0x0008  // If set, separate CSV fields with a space, otherwise there is no space between fields (see general format)
+      spaceBetweenFields = 0x0008,  // If set, separate CSV fields with a space, otherwise there is no space between fields (see general format)
+      RESPONSE_FORMAT_VALUE32 = lineFeed | timeStamp // one reply a line: the 32-bit value and its timestamp
     }
 
     public enum Command
@@ -1759,6 +1778,13 @@ namespace SyreLix {
       ResponseFormat = 0x15,
       Command = 0x16,
       EnumCount = 0x17,
+      // Other names the programs and QSBMotorControl use for the same addresses.
+      MotorControl = Command,
+      REGISTER_CONFIG = EncoderMode,
+      REGISTER_IO = DigitalIO,
+      REGISTER_IO_CONFIG = DigitalIOConfiguration,
+      REGISTER_ENCODER_COUNT = ReadEncoder,
+      REGISTER_FILTER = IntervalRate,
     }
 
     /// <summary>
@@ -1809,7 +1835,75 @@ namespace SyreLix {
     public enum InterruptPolarity
     {
       Low_High = 0,
-      High_Low = 1
+      High_Low = 1,
+      // The panel's names: its checked polarity toggle reads "High->Low".
+      RisingEdge = High_Low,
+      FallingEdge = Low_High
+    }
+
+    /// <summary>
+    /// Register addresses under the names DevicePanelQSB uses. StreamEnable and StreamCommands lie
+    /// past the register map; a board without them echoes the write.
+    /// </summary>
+    public enum CommandRegister
+    {
+      MotorSetup = (int)Register.EncoderMode,
+      MotorControl_AssociatedInput = (int)Register.DigitalIOConfiguration,
+      CounterMode_0 = (int)Register.CounterMode0,
+      CounterMode_1 = (int)Register.CounterMode1,
+      ClearCounterStatus = (int)Register.EncoderStatus,
+      StreamEnable = 0x17,
+      StreamCommands = 0x18
+    }
+
+    [Flags]
+    public enum StreamEnable
+    {
+      TimestampEnable = 0x01,
+      HighResolutionTimestamp = 0x02
+    }
+
+    /// <summary>
+    /// Values of the ResponseFormat register.
+    /// </summary>
+    public enum StreamFormat
+    {
+      BinaryWordStream = (int)ResponseFormatFlags.RESPONSE_FORMAT_VALUE32
+    }
+
+    public enum StreamCommands
+    {
+      AdditionalInfo = 0x01
+    }
+
+    /// <summary>
+    /// Fields of the EncoderMode register.
+    /// </summary>
+    public enum MotorSetup
+    {
+      EncoderModeMask = 0x0F,
+      EncoderModeQuadratureMode = (int)EncoderMode.Quadrature,
+      EncoderModePWMMode = (int)EncoderMode.PWM,
+      EncoderModeAnalogMode = (int)EncoderMode.Analog,
+      EncoderModePWMResolutionMask = (int)EncoderMode.PWMResolution12Bit
+    }
+
+    /// <summary>
+    /// Bit masks of CounterMode0 (quadrature, counter mode, index) and CounterMode1 (the rest).
+    /// </summary>
+    public enum CounterMode
+    {
+      QuadratureModeMask = 0x03,
+      CounterModeMask = 0x0C,
+      IndexConfigurationMask = 0x30,
+      SynchronousIndexConfigurationMask = 0x40,
+      CountingDisabled = (int)CounterControlFlags.disabled,
+      IndexInverted = (int)CounterControlFlags.invertIndex,
+      TriggerIndexPulse = (int)CounterControlFlags.triggerOnIndex,
+      TriggerOnMatch = (int)CounterControlFlags.triggerOnMatch,
+      TriggerOnRollover = (int)CounterControlFlags.triggerOnRollover,
+      TriggerOnRollunder = (int)CounterControlFlags.triggerOnRollunder,
+      InvertBIgnored = (int)CounterControlFlags.invertCountDirection
     }
     #endregion QSB Enums
 

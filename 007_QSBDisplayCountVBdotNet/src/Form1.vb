@@ -39,7 +39,7 @@ Public Class Form1
             Me.cbPorts.Items.Add(port)
         Next
         Me.cbBaudRate.SelectedIndex = 6
-        Me.cbPorts.SelectedIndex = 0
+        If Me.cbPorts.Items.Count > 0 Then Me.cbPorts.SelectedIndex = 0
 
         mInputStatusControls(0) = Me.picInputBit0Indicator
         mInputStatusControls(1) = Me.picInputBit1Indicator

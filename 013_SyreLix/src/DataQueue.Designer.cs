@@ -5,9 +5,9 @@ namespace SyreLix
 {
     [ClassInterface(ClassInterfaceType.AutoDual)]
     [ComVisible(true)]
-    public class DataQueue
+    public class DataQueue<T>
     {
-        private readonly char[] mQueue;         // the actual data
+        private readonly T[] mQueue;         // the actual data
         private readonly int mMaxSize;          // the maximum size of the queue
         private int mHead;                      // where to add the next byte
         private int mTail;                      // where to get the next byte
@@ -17,7 +17,7 @@ namespace SyreLix
         public DataQueue(int maxSize)
         {
             mMaxSize = maxSize;     // set the maximum size
-            mQueue = new char[maxSize];     // create the queue
+            mQueue = new T[maxSize];     // create the queue
             mHead = 0;              // initialize the head position
             mTail = 0;              // initialize the tail position
             mSize = 0;              // initialize the queue size
@@ -56,7 +56,7 @@ namespace SyreLix
             }
         }
 
-        public void Add(char c)
+        public void Add(T c)
         {
             if (IsFull)     // make sure there's room in the Queue
                 throw new Exception("DataQueue Overflow.");
@@ -75,23 +75,23 @@ namespace SyreLix
         // NOTE: Since multiple characters could be added using this function, the
         // Queue could be overflowed even if the IsFull flag is not set if the
         // resulting Queue Length is > MaxLength.
-        public void Add(string data)
+        public void Add(T[] data)
         {
             if (mSize + data.Length > mMaxSize) // make sure the data will fit
                 throw new Exception("DataQueue Overflow.");
 
             // add the new bytes. No need to lock here because we know the array has
-            // room for the new data and the Add(char) function already handles locking
-            foreach (char c in data)
+            // room for the new data and the Add(T) function already handles locking
+            foreach (T c in data)
                 Add(c);
         }
 
-        public char Get()   // get the next character in the Queue
+        public T Get()   // get the next character in the Queue
         {
             if (IsEmpty)
                 throw new Exception("DataQueue Underflow");
 
-            char retVal;
+            T retVal;
             lock(mQueueLock)
             {                 
                 mSize--;    // decrement the size
@@ -106,10 +106,10 @@ namespace SyreLix
             return retVal;
         }
 
-        public char[] Get(ref int size) // copies the first 'size' chars into an array
+        public T[] Get(ref int size) // copies the first 'size' chars into an array
         {                               // and returns the number read. Then shrink 
                                         // QueueSize by that number
-            char[] retVal = new char[size]; // create a new array to hold the data
+            T[] retVal = new T[size]; // create a new array to hold the data
             int count = 0;
 
             while (mSize > 0 && count < size) // read until we have read as much as requested or the array is empty
@@ -120,11 +120,11 @@ namespace SyreLix
             return retVal;
         }        
 
-        public char[] Peek(ref int size)     // returns (copies) the first 'size' chars 
+        public T[] Peek(ref int size)     // returns (copies) the first 'size' chars 
                                             // in the Queue without changing the Queue Size
 
         {
-            char[] retVal = new char[size];
+            T[] retVal = new T[size];
             int count = 0, index = 0;
 
             lock (mQueueLock)

@@ -497,16 +497,15 @@ namespace SyreLix
 		}
 
 		/// <summary>
-		/// LoadSupportedDeviceTypes: Load the supported device types. This looks at all the USD*.dll file that are in the startup path
+		/// LoadSupportedDeviceTypes: Load the supported device types. This looks at the GALRAVEL.dll file that is in the startup path
 		/// looking for things that\ are derived from IDevice. It instantiates instances of the device for each one found.
 		/// *NOTE*: This implementation if very memory intensive as it leaks the dll handles until the process terminates.
 		/// It needs to be fixed so unmanaged memory is properly closed off after the DLL is no longer used.
 		/// </summary>
 		public void LoadSupportedDeviceTypes()
 		{
-			// Only assemblies whose file names start with USD in the startup folder are treated as
-			// plug-ins.
-			string[] devicePaths = Directory.GetFiles(Application.StartupPath, "USD*.dll");
+			// The device library GALRAVEL.dll in the startup folder holds the device types.
+			string[] devicePaths = Directory.GetFiles(Application.StartupPath, "GALRAVEL.dll");
 
 			// The list is cleared first, so a reload replaces the device types rather than adding
 			// duplicates.

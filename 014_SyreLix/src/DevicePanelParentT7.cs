@@ -142,6 +142,7 @@ namespace SyreLix
 
             mT7Parent.OnDeviceAdded += new EventHandler(DevicePanelParentT7_OnDeviceAdded);
             mT7Parent.OnDeviceRemoved += new EventHandler(DevicePanelParentT7_OnDeviceRemoved);
+            mT7Parent.OnError += new ErrorMessageEventHandler(DevicePanelParentT7_OnError);
 
             lblDeviceCount.Text = mT7Parent.Devices.Length.ToString();
 

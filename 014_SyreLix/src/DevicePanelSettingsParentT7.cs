@@ -13,8 +13,6 @@ namespace SyreLix
         #region Constructors ---------------------------------------------
         public static DevicePanelSettingsParentT7 XmlRead( T7 t7 )
         {
-            // Reads under the "T7" key but XmlWrite saves under "SEI Bus"; changing either key
-            // changes which stored file is found.
             DevicePanelSettingsParentT7 mDevicePanelSettings = (DevicePanelSettingsParentT7)XmlRead( typeof( DevicePanelSettingsParentT7 ), "T7", t7.ToString() );
             // A null result falls back to defaults, so callers never receive null.
             if (mDevicePanelSettings == null) {
@@ -24,7 +22,7 @@ namespace SyreLix
         }
         public bool XmlWrite( T7 t7 )
         {
-            return base.XmlWrite( "SEI Bus", t7.ToString() );
+            return base.XmlWrite( "T7", t7.ToString() );
         }
         #endregion
         #region Public Properties

@@ -150,4 +150,13 @@ namespace Microsoft.Office.Interop.Excel
         }
         #endregion
     }
+
+    /// <summary>
+    /// SaveAs's AccessMode; only xlNoChange is used.
+    /// </summary>
+    [TypeIdentifier("00020813-0000-0000-C000-000000000046", "Microsoft.Office.Interop.Excel.XlSaveAsAccessMode")]
+    public enum XlSaveAsAccessMode
+    {
+        xlNoChange = 1
+    }
 }

@@ -1,0 +1,3 @@
+// Namespaces that files name in a using directive without using anything from them.
+namespace SyreLix.Events { }
+namespace PCUtil { }

@@ -1,0 +1,101 @@
+using System;
+using System.Collections.Generic;
+using System.Diagnostics;
+using System.IO;
+using System.Linq;
+using Xunit;
+
+namespace SyreLix.Tests
+{
+	/// <summary>
+	/// T7 against the T7 stand-in (DeviceStandIn t7), whose port is a COMn link in a temporary current folder.
+	/// Needs LD_PRELOAD of stubs/serialshim/libserialshim.so (test.sh sets it).
+	/// </summary>
+	[Collection("CurrentFolder")]
+	public class T7Tests
+	{
+		static void OnBus(string port, string t7s, Action test)
+		{
+			string dir = Path.Combine(Path.GetTempPath(), "t7-" + Guid.NewGuid().ToString("N")), current = Environment.CurrentDirectory;
+			Directory.CreateDirectory(dir);
+			string exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DeviceStandIn.exe");
+			Process bus = Process.Start(new ProcessStartInfo("mono", exe + " t7 --link=" + port + " --quit-on-eof --t7=" + t7s)
+			{
+				WorkingDirectory = dir, UseShellExecute = false, RedirectStandardInput = true, RedirectStandardOutput = true
+			});
+			try
+			{
+				Assert.StartsWith("ready", bus.StandardOutput.ReadLine());
+				Environment.CurrentDirectory = dir;
+				test();
+			}
+			finally
+			{
+				Environment.CurrentDirectory = current;
+				bus.StandardInput.Close();
+				bus.WaitForExit(5000);
+				Directory.Delete(dir, true);
+			}
+		}
+
+		[Fact]
+		public void PingSearchesTheBaudRatesAndReadsTheT7sUpToTheLimit()
+		{
+			OnBus("COM51", "1:4392:T7-SSI:9.13:19200,4:4395:T7-485:10.2:19200,7:4398:T7-SSI:9.13:19200", () =>
+			{
+				T7 bus = new T7() { Connection = "COM51", Address = 126 };
+				bus.ScanSettings.LimitDeviceCount = 2;
+				Assert.True(bus.Ping(true, false));
+				Assert.Equal(19200, bus.BaudRate);
+				T7 second = (T7)bus.Devices[1];
+				int serial = 0;
+				string firmware = "", type = "";
+				short speed = 0;
+				Assert.True(second.GetDeviceInfo(ref serial, ref firmware, ref type, ref speed));
+				Assert.Equal(new object[] { 2, (byte)4, 4395, "10.2", "T7-485", (short)19200 }, new object[] { bus.DeviceCount, second.Address, serial, firmware, type, speed });
+				bus.Close();
+				Assert.False(bus.IsOpen);
+				Assert.Equal(0, bus.DeviceCount);
+			});
+		}
+
+		[Fact]
+		public void BaudRateSetOnTheBusChangesEveryT7AndThePort()
+		{
+			OnBus("COM52", "2:100:T7-SSI:9.13:9600,3:101:T7-SSI:9.13:9600", () =>
+			{
+				T7 bus = new T7() { Connection = "COM52" };
+				Assert.True(bus.Ping(true, true));
+				bus.BaudRate = 19200;
+				List<string> log = new List<string>();
+				bus.OnDataSent += args => log.Add(args.Data);
+				bus.OnDataReceived += args => log.Add(args.Data);
+				byte[] reply = new byte[20];
+				int count = 10;
+				bus.SendReceive(new byte[] { 3, 1, 2 }, 3, ref reply, ref count, 150);
+				Assert.Equal(new[] { "Sent: 03 01 02", "Received: 03 01 00 00 00 65 00 00 4B 00" }, log);
+				int serial = 0;
+				string firmware = "", type = "";
+				short speed = 0;
+				Assert.True(((T7)bus.Devices[0]).GetDeviceInfo(ref serial, ref firmware, ref type, ref speed));
+				Assert.Equal(19200, speed);
+				bus.Close();
+			});
+		}
+
+		[Fact]
+		public void PingWithoutAT7ReportsThroughOnError()
+		{
+			OnBus("COM53", "5:1:T7-SSI:9.13:19200", () =>
+			{
+				T7 bus = new T7() { Connection = "COM53" };
+				List<string> errors = new List<string>();
+				bus.OnError += args => errors.Add(args.Message);
+				Assert.False(bus.Ping(true, true));
+				Assert.Equal(new[] { "No T7 found on COM53." }, errors);
+				Assert.Null(new T7().USDInternalCreateInstance("COM54"));
+				bus.Close();
+			});
+		}
+	}
+}
