@@ -99,11 +99,12 @@ namespace SyreLix
         }
 
         /// <summary>
-        /// "A2 on COM3 address 5"; a prototype without a port is just "A2". Used for lists and settings file names.
+        /// Port and address as "COM3.5", the key under which programs keep an A2's settings; a prototype without a port
+        /// is just "A2".
         /// </summary>
         public override string ToString()
         {
-            return Connection == null ? PRODUCT : PRODUCT + " on " + Connection + " address " + Address;
+            return Connection == null ? PRODUCT : Connection + "." + Address;
         }
 
         internal static ScanSettings NewScanSettings()

@@ -138,16 +138,19 @@ namespace SyreLix
 
         /// <summary>
         /// Sends bytes and waits up to timeoutMS for bytesExpected bytes, which then holds the count received;
-        /// both directions are reported through OnDataSent and OnDataReceived.
+        /// both directions are reported through OnDataSent and OnDataReceived, one exchange at a time.
         /// </summary>
         public bool SendReceive(byte[] outputBuffer, int bytesToSend, ref byte[] inputBuffer, ref int bytesExpected, int timeoutMS)
         {
-            int expected = bytesExpected;
-            OnDataSent?.Invoke(new MessageEventArgs(this, "Sent " + BitConverter.ToString(outputBuffer, 0, bytesToSend).Replace('-', ' ')));
-            bool success = mPort.SendReceive(outputBuffer, bytesToSend, ref inputBuffer, ref bytesExpected, timeoutMS);
-            if (bytesExpected > 0 && (success || bytesExpected != expected))
-                OnDataReceived?.Invoke(new MessageEventArgs(this, "Received " + BitConverter.ToString(inputBuffer, 0, bytesExpected).Replace('-', ' ')));
-            return success;
+            lock (mPort)
+            {
+                int expected = bytesExpected;
+                OnDataSent?.Invoke(new MessageEventArgs(this, "Sent " + BitConverter.ToString(outputBuffer, 0, bytesToSend).Replace('-', ' ')));
+                bool success = mPort.SendReceive(outputBuffer, bytesToSend, ref inputBuffer, ref bytesExpected, timeoutMS);
+                if (bytesExpected > 0 && (success || bytesExpected != expected))
+                    OnDataReceived?.Invoke(new MessageEventArgs(this, "Received " + BitConverter.ToString(inputBuffer, 0, bytesExpected).Replace('-', ' ')));
+                return success;
+            }
         }
 
         public override string ToString()

@@ -422,13 +422,16 @@ namespace SyreLix
 
 		private void flowLayoutPanel1_Resize(object sender, EventArgs e)
 		{
-			statusStrip1.Top = flowLayoutPanel1.Bottom;
-			Height = statusStrip1.Bottom;
+			// The panel sizes itself to its contents, which leaves out the anchored flow panel, so
+			// the flow panel plus the status strip docked below it is kept as the least height.
+			MinimumSize = new Size(0, flowLayoutPanel1.Bottom + statusStrip1.Height);
 		}
 
 		private void DevicePanelQSB_Resize(object sender, EventArgs e)
 		{
-			statusStrip1.Width = Width;
+			// The panel can change size in the middle of a layout, after the status strip was docked,
+			// so the strip is put back at the bottom.
+			statusStrip1.Top = Height - statusStrip1.Height;
 		}
 		#endregion
 	}

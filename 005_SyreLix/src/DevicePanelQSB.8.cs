@@ -142,7 +142,22 @@ namespace SyreLix
 
 		private void btnStart_Click(object sender, EventArgs e)
 		{
-			WriteMotor(() => { if (optJog.Checked) mMotor.Jog(); else mMotor.Move(); }, "btnStart_Click");
+			// The fields are sent first, so the motor runs by what they show.
+			WriteMotor(() =>
+			{
+				mMotor.SetAcceleration((uint)nudAcceleration.Value);
+				if (optJog.Checked)
+				{
+					mMotor.SetJogRate((int)nudJogRate.Value);
+					mMotor.Jog();
+				}
+				else
+				{
+					mMotor.SetStepRate((uint)nudStepRate.Value);
+					mMotor.SetStepsToMove((int)nudStepsToMove.Value);
+					mMotor.Move();
+				}
+			}, "btnStart_Click");
 		}
 
 		private void btnStop_Click(object sender, EventArgs e)
@@ -618,21 +633,22 @@ namespace SyreLix
 		/// </summary>
 		private void ProcessMessageQueue()
 		{
+			MessageEventArgs[] messages;
+			lock (mLogMessages)
+			{
+				messages = mLogMessages.ToArray();
+				mLogMessages.Clear();
+			}
+			if (messages.Length == 0)
+			{
+				return;
+			}
 			ListViewItem item = null;
 			lvActivity.BeginUpdate();
 			try
 			{
-				while (true)
+				foreach (MessageEventArgs args in messages)
 				{
-					MessageEventArgs args;
-					lock (mLogMessages)
-					{
-						if (mLogMessages.Count == 0)
-						{
-							break;
-						}
-						args = mLogMessages.Dequeue();
-					}
 					string time = args.TimeStamp.ToShortDateString() + " " + args.TimeStamp.ToLongTimeString();
 					item = (lvActivity.Items.Count > 0) ? lvActivity.Items[lvActivity.Items.Count - 1] : null;
 					if ((item != null) && (item.SubItems[COL_DESCRIPTION_INDEX].Text == args.Data))
@@ -649,14 +665,11 @@ namespace SyreLix
 					}
 					toolStripStatusLabel1.Text = args.Data;
 				}
-				if (item != null)
+				while (lvActivity.Items.Count > MAX_ACTIVITY_LOG_ENTRIES)
 				{
-					while (lvActivity.Items.Count > MAX_ACTIVITY_LOG_ENTRIES)
-					{
-						lvActivity.Items.RemoveAt(0);
-					}
-					item.EnsureVisible();
+					lvActivity.Items.RemoveAt(0);
 				}
+				item.EnsureVisible();
 			}
 			finally
 			{
@@ -696,14 +709,14 @@ namespace SyreLix
 					}
 				}
 
-				// Speed changes with time even while the count stays.
-				if ((mCountRead != mLastCountRead) || optSpeed.Checked)
+				// "None" leaves a view as it is. Speed changes with time even while the count stays.
+				if (!optCounterUpdateDisabled.Checked && ((mCountRead != mLastCountRead) || optSpeed.Checked))
 				{
 					mLastCountRead = mCountRead;
 					UpdateCount();
 				}
 
-				if (mEncoderStatus != mLastEncoderStatus)
+				if (!optStatusUpdateDisabled.Checked && (mEncoderStatus != mLastEncoderStatus))
 				{
 					mLastEncoderStatus = mEncoderStatus;
 					// Status bits 0 to 7; bit 2, power loss, has no light.
@@ -718,7 +731,7 @@ namespace SyreLix
 					lblStatusRegister.Text = "0x" + mEncoderStatus.ToString("X2");
 				}
 
-				if ((mDigitalIO != null) && (mIOValue != mLastIOValue))
+				if ((mDigitalIO != null) && !optDigitalIOUpdateDisabled.Checked && (mIOValue != mLastIOValue))
 				{
 					mLastIOValue = mIOValue;
 					// An input is low when its light is on.

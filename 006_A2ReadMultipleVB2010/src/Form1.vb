@@ -70,6 +70,8 @@ Public Class Form1
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        ' The designer's control values went through the change handlers into the settings; read the saved ones again.
+        mDeviceSettings = Nothing
 
     End Sub
     Private Sub Initialize()

@@ -264,10 +264,10 @@ Public Class Form1
             If mQSB IsNot Nothing Then
                 If mQSB.DigitalIO IsNot Nothing Then
                     Try
-                        ioDirection(0) = CInt(IIf(toggleDirectionBit0.Checked, QSB.IODirection.OUTPUT, QSB.IODirection.INPUT))
-                        ioDirection(1) = CInt(IIf(toggleDirectionBit1.Checked, QSB.IODirection.OUTPUT, QSB.IODirection.INPUT))
-                        ioDirection(2) = CInt(IIf(toggleDirectionBit2.Checked, QSB.IODirection.OUTPUT, QSB.IODirection.INPUT))
-                        ioDirection(3) = CInt(IIf(toggleDirectionBit3.Checked, QSB.IODirection.OUTPUT, QSB.IODirection.INPUT))
+                        ioDirection(0) = CInt(IIf(toggleDirectionBit0.Checked, QSB.IODirection.INPUT, QSB.IODirection.OUTPUT))
+                        ioDirection(1) = CInt(IIf(toggleDirectionBit1.Checked, QSB.IODirection.INPUT, QSB.IODirection.OUTPUT))
+                        ioDirection(2) = CInt(IIf(toggleDirectionBit2.Checked, QSB.IODirection.INPUT, QSB.IODirection.OUTPUT))
+                        ioDirection(3) = CInt(IIf(toggleDirectionBit3.Checked, QSB.IODirection.INPUT, QSB.IODirection.OUTPUT))
 
                         outputState(0) = False
                         outputState(1) = False

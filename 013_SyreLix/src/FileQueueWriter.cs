@@ -105,7 +105,7 @@ namespace SyreLix
 	}
 
 	/// <summary>
-	/// Hands out one writer per file, so two writers never write the same file.
+	/// Hands out one writer per file, stopping the file's previous writer, so two writers never write the same file.
 	/// </summary>
 	public class FileQueueManager
 	{
@@ -122,11 +122,13 @@ namespace SyreLix
 			lock (mWriters)
 			{
 				string key = Path.GetFullPath(fileName);
-				if (!mWriters.TryGetValue(key, out FileQueueWriter writer))
+				// A new request replaces the file's writer, so its header and append setting apply.
+				if (mWriters.TryGetValue(key, out FileQueueWriter old))
 				{
-					writer = new FileQueueWriter(fileName, header, append);
-					mWriters.Add(key, writer);
+					old.Stop();
 				}
+				FileQueueWriter writer = new FileQueueWriter(fileName, header, append);
+				mWriters[key] = writer;
 				return writer;
 			}
 		}

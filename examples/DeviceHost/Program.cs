@@ -26,7 +26,6 @@ namespace DeviceHost
 					if (args.IsConnected) AddPanel(args.Device); else RemovePanel(args.Device);
 				}));
 				mDeviceManager.Initialize(false);
-				foreach (IDevice device in mDeviceManager.Devices) AddPanel(device);
 			};
 			FormClosing += (s, e) => mDeviceManager.Shutdown();
 		}
@@ -42,7 +41,7 @@ namespace DeviceHost
 		void RemovePanel(IDevice device)
 		{
 			foreach (DevicePanel panel in mPanels.Controls)
-				if (panel.Device == device) { mPanels.Controls.Remove(panel); return; }
+				if (panel.Device == device) { panel.Close(); return; }
 		}
 
 		[STAThread]

@@ -58,10 +58,12 @@ sealed class QsbDevice : Device
 		Restart(on);
 	}
 
-	// Streams stop; the banner follows after a 50 ms boot unless DTR drops first.
+	// Streams stop, a partial request is dropped; the banner follows after a 50 ms boot unless DTR drops first.
 	void Restart(bool boot)
 	{
 		Array.Clear(streaming, 0, streaming.Length);
+		request.Clear();
+		request.Clear();
 		bootAt = boot ? Now + 50 : 0;
 	}
 

@@ -20,6 +20,9 @@ public class SerialPort : System.IO.Ports.SerialPort
 
 	public new int ReceivedBytesThreshold { get; set; } = 1;
 
+	// Mono's ReadExisting waits ReadTimeout and throws when nothing waits; .NET returns "".
+	public new string ReadExisting() => BytesToRead > 0 ? base.ReadExisting() : "";
+
 	// Raised on a background thread when new bytes wait and their number reaches ReceivedBytesThreshold.
 	public new event SerialDataReceivedEventHandler DataReceived
 	{

@@ -48,7 +48,7 @@ namespace SyreLix.Tests
 				SEIBus bus = (SEIBus)prototype.USDInternalCreateInstance("COM41", prototype.ScanSettings);
 				A2[] a2s = bus.Devices.Cast<A2>().ToArray();
 				Assert.Equal(new byte[] { 2, 5 }, a2s.Select(a2 => a2.Address));
-				Assert.Equal("A2 on COM41 address 5", a2s[1].ToString());
+				Assert.Equal("COM41.5", a2s[1].ToString());
 				Assert.NotEqual(a2s[0].SerialNumber, a2s[1].SerialNumber);
 				bus.Close();
 				Assert.False(bus.IsOpen);

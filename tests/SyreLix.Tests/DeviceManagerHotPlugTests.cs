@@ -23,12 +23,19 @@ namespace SyreLix.Tests
 
 			string port = "COM97";
 			File.Delete(port);
-			var changes = new List<string>();
+			var changes = new List<bool>();
 			var changed = new SemaphoreSlim(0);
 			DeviceManager manager = new DeviceManager();
-			manager.OnPortChanged += args => { lock (changes) changes.Add(args.Connection + (args.Added ? " added" : " removed")); changed.Release(); };
+			manager.OnPortChanged += args =>
+			{
+				if (args.Connection == port)
+				{
+					changes.Add(args.Added);
+					changed.Release();
+				}
+			};
 			manager.GetPortNames();
-			manager.Initialize(new string[0], null, new List<IDevice>(), false);
+			manager.Initialize(new string[0], null, null, false);
 			try
 			{
 				File.WriteAllText(port, "");
@@ -41,7 +48,7 @@ namespace SyreLix.Tests
 				File.Delete(port);
 				manager.Shutdown();
 			}
-			Assert.Equal(new[] { port + " added", port + " removed" }, changes);
+			Assert.Equal(new[] { true, false }, changes);
 		}
 	}
 }

@@ -4,20 +4,24 @@ Public Class ProgramTests
 
     <Fact>
     Sub A2HelloWorld_SavesPortAndAddressOnCloseAndRestoresThemOnStart()
-        Dim settings As Object = GetType(A2HelloWorldVB2010.Form1).Assembly.GetType("A2HelloWorldVB2010.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Dim settingsType As Type = GetType(A2HelloWorldVB2010.Form1).Assembly.GetType("A2HelloWorldVB2010.My.MySettings")
+        ' Values differ from run to run, so what an earlier run saved cannot pass for this one.
+        Dim rnd As New Random, port As String = "COM" & rnd.Next(10, 1000), address As Integer = rnd.Next(15)
         Using f As New A2HelloWorldVB2010.Form1
             Dim ports As ComboBox = Member(f, "cbPorts")
-            ports.SelectedIndex = ports.Items.Add("COM9")
+            ports.SelectedIndex = ports.Items.Add(port)
             Assert.Equal(15D, Member(f, "nudAddress").Value)
-            Member(f, "nudAddress").Value = 7
+            Member(f, "nudAddress").Value = address
             Run(f, "Form1_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False))
         End Using
-        settings.Reload()
-        Assert.Equal("COM9", settings.COMPort)
+        ' A new settings object reads what was saved.
+        Dim saved As Object = Activator.CreateInstance(settingsType, True)
+        Assert.Equal(port, saved.COMPort)
+        Assert.Equal(address, saved.Address)
         Using f As New A2HelloWorldVB2010.Form1
-            ' COM9 is not among the machine's ports, so no connection is tried.
+            ' The saved port is not among the machine's ports, so no connection is tried.
             Run(f, "Form1_Load", f, EventArgs.Empty)
-            Assert.Equal(7D, Member(f, "nudAddress").Value)
+            Assert.Equal(CDec(address), Member(f, "nudAddress").Value)
         End Using
     End Sub
 
@@ -38,12 +42,27 @@ Public Class ProgramTests
 
     <Fact>
     Sub A2ReadMultiple_CheckedPortsJoinWithCommas()
-        Using f As New A2ReadMultipleVB2010.Form1
+        ' The form takes its A2 prototype from GALRAVEL.dll in the startup folder, which under the test
+        ' runner is the runner's own; so the prototype is handed in before the constructor runs.
+        Dim t As Type = GetType(A2ReadMultipleVB2010.Form1)
+        Using f As A2ReadMultipleVB2010.Form1 = Runtime.Serialization.FormatterServices.GetUninitializedObject(t)
+            f.A2DeviceType = New A2
+            t.GetConstructor(Type.EmptyTypes).Invoke(f, Nothing)
             Dim ports As ListView = Member(f, "lvPorts")
             ports.Items.Add("COM3").Checked = True
             ports.Items.Add("COM4")
             ports.Items.Add("COM5").Checked = True
             Assert.Equal("COM3,COM5", f.GetSelectedPorts())
+        End Using
+    End Sub
+
+    <Fact>
+    Sub QSBSample_StreamedCountShowsOnLabelAndGauge()
+        Using f As New QSBSampleVBDotNet.MainForm
+            Run(f, "UpdateCount", 250UI)
+            Assert.Equal("250", Member(f, "labelCount").Text)
+            Assert.Equal(250, Member(f, "mGauge").Value)
+            Run(f, "MainForm_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False))
         End Using
     End Sub
 
