@@ -15,4 +15,5 @@ while [ $# -gt 0 ] && [ "$1" != "--" ]; do
 	shift
 done
 shift
-LD_PRELOAD="$R/stubs/serialshim/libserialshim.so" MONO_IOMAP=all "$@"
+# The panels keep their settings under %AppData%, which Linux does not set.
+AppData="${AppData:-$HOME/.config}" LD_PRELOAD="$R/stubs/serialshim/libserialshim.so" MONO_IOMAP=all "$@"

@@ -34,7 +34,7 @@ namespace DeviceHost
 		{
 			DevicePanel panel = device.GetPanel();
 			if (panel == null || mPanels.Controls.Contains(panel)) return;
-			panel.OnDeviceClosing += (s, e) => BeginInvoke((Action)(() => mPanels.Controls.Remove(panel)));
+			panel.OnDeviceClosing += (s, e) => BeginInvoke((Action)(() => { mPanels.Controls.Remove(panel); panel.Dispose(); }));
 			mPanels.Controls.Add(panel);
 		}
 
