@@ -11,7 +11,8 @@ while [ $# -gt 0 ] && [ "$1" != "--" ]; do
 	mono "$R/stubs/DeviceStandIn/bin/Debug/net48/DeviceStandIn.exe" $1 < /dev/null > "$log" 2>&1 &
 	pids+=($!)
 	for _ in $(seq 50); do grep -q "^ready\|^error\|^Syntax" "$log" && break; sleep 0.1; done
-	head -1 "$log" >&2
+	tail -f "$log" >&2 &
+	pids+=($!)
 	shift
 done
 shift

@@ -63,7 +63,6 @@ sealed class QsbDevice : Device
 	{
 		Array.Clear(streaming, 0, streaming.Length);
 		request.Clear();
-		request.Clear();
 		bootAt = boot ? Now + 50 : 0;
 	}
 
