@@ -25,7 +25,7 @@ for t in $TESTS; do
 	xml="TestResults/$(basename "$t" .dll).xml"
 	rm -f "$xml"
 	LD_PRELOAD="$shim" MONO_IOMAP=all \
-		timeout 900 xvfb-run -a mono "$RUNNER" "$t" -noshadow -xml "$xml" || status=1
+		timeout 900 xvfb-run -a mono "$RUNNER" "$t" -noshadow -parallel none -xml "$xml" || status=1
 done
 python3 - <<'PY'
 import glob, xml.etree.ElementTree as ET
