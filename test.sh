@@ -3,6 +3,8 @@
 # Ends with one line "N passed, N failed" summed from the xunit runner's XML.
 set -euo pipefail
 cd "$(dirname "$0")"
+# One X server for all the test runs (the forms need a display).
+if [ -z "${DISPLAY:-}" ]; then exec xvfb-run -a -s "-screen 0 1280x1024x24" bash "$0" "$@"; fi
 
 # Test assemblies; SyreLix.sln builds every part.
 TESTS="
@@ -25,7 +27,7 @@ for t in $TESTS; do
 	xml="TestResults/$(basename "$t" .dll).xml"
 	rm -f "$xml"
 	LD_PRELOAD="$shim" MONO_IOMAP=all \
-		timeout 900 xvfb-run -a mono "$RUNNER" "$t" -noshadow -parallel none -xml "$xml" || status=1
+		timeout 900 mono "$RUNNER" "$t" -noshadow -parallel none -xml "$xml" || status=1
 done
 python3 - <<'PY'
 import glob, xml.etree.ElementTree as ET
