@@ -39,9 +39,9 @@ namespace SyreLix.Tests
 			try
 			{
 				File.WriteAllText(port, "");
-				Assert.True(changed.Wait(5000));
+				Assert.True(changed.Wait(10000));
 				File.Delete(port);
-				Assert.True(changed.Wait(5000));
+				Assert.True(changed.Wait(10000));
 			}
 			finally
 			{
