@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Diagnostics;
 using System.IO;
 using System.Linq;
@@ -82,6 +83,24 @@ namespace SyreLix.Tests
 				{
 					a2.Close();
 				}
+			});
+		}
+
+		[Fact]
+		public void BytesSentOnTheBusAndTheReplyAreBothReported()
+		{
+			OnBus("COM44", "--a2=2", _ =>
+			{
+				SEIBus bus = SEIBusManagerSingleton.Instance.GetBus("COM44");
+				List<string> log = new List<string>();
+				bus.OnDataSent += args => log.Add(args.Data);
+				bus.OnDataReceived += args => log.Add(args.Data);
+				bus.Open();
+				byte[] reply = new byte[20];
+				int count = 10;
+				bus.SendReceive(new byte[] { 0x82, 0x01, 0x83 }, 3, ref reply, ref count, 150);
+				bus.Close();
+				Assert.Equal(new[] { "Sent 82 01 83", "Received C2 01 C3" }, log);
 			});
 		}
 
