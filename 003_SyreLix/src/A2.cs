@@ -2,7 +2,6 @@ using System;
 using System.Drawing;
 using System.IO.Ports;
 using System.Runtime.InteropServices;
-using System.Text;
 using System.Threading;
 
 namespace SyreLix
@@ -25,11 +24,10 @@ namespace SyreLix
         private int mSerialNumber;
         private string mFirmwareVersion = string.Empty;
         private ScanSettings mScanSettings;
-        private readonly StringBuilder mErrorMessage = new StringBuilder();
 
         public event DevicePropertyEventHandler OnCountChange;
         public event MessageEventHandler OnDataSent, OnDataReceived;
-        public event EventHandler OnOpened, OnClosed, OnDisabled, OnEnabled;
+        public event EventHandler OnClosed;
         public event ErrorMessageEventHandler OnError;
 
         public string PortName
@@ -135,11 +133,6 @@ namespace SyreLix
         }
 
         #region IDevice
-        public IDevice USDInternalCreateInstance(string connection)
-        {
-            return USDInternalCreateInstance(connection, ScanSettings);
-        }
-
         /// <summary>
         /// Device search on a port: opens an A2 at every answering address from AddressStart to AddressEnd until the bus
         /// holds LimitDeviceCount of them; returns the bus (whose Devices are the A2s), or null when none answered.
@@ -164,22 +157,6 @@ namespace SyreLix
             return bus.DeviceCount > 0 ? bus : null;
         }
 
-        public string ErrorMessage
-        {
-            get { return mErrorMessage.ToString(); }
-        }
-
-        public void AddErrorMessage(string errMsg, int error, Priority priority)
-        {
-            mErrorMessage.AppendLine(errMsg);
-            OnError?.Invoke(new ErrorMessageEventArgs(this, errMsg, error, priority));
-        }
-
-        public void ClearErrors()
-        {
-            mErrorMessage.Clear();
-        }
-
         public int SerialNumber
         {
             get { return mSerialNumber; }
@@ -199,13 +176,6 @@ namespace SyreLix
         {
             get { return PRODUCT; }
         }
-
-        public string SharedBus
-        {
-            get { return Connection; }
-        }
-
-        public bool Enabled { get; set; } = true;
 
         /// <summary>
         /// The bare port name, e.g. "COM3".
@@ -250,7 +220,6 @@ namespace SyreLix
             mBus.Add(this);
             object polling = mPolling = new object();
             new Thread(() => Poll(polling)) { IsBackground = true, Name = ToString() + " Poll" }.Start();
-            OnOpened?.Invoke(this, EventArgs.Empty);
         }
 
         public void Close()
@@ -268,11 +237,6 @@ namespace SyreLix
         public bool IsOpen
         {
             get { return mClientId >= 0 && mBus.IsOpen; }
-        }
-
-        public void Reset()
-        {
-            mBus?.Reset();
         }
 
         public Icon GetIcon()

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.IO.Ports;
 using System.Runtime.InteropServices;
-using System.Text;
 
 namespace SyreLix
 {
@@ -28,12 +27,11 @@ namespace SyreLix
 
         private readonly SerialPortGuard mPort;
         private readonly List<A2> mDevices = new List<A2>();
-        private readonly StringBuilder mErrorMessage = new StringBuilder();
         private int mClientId = -1;
         private DevicePanel mPanel;
 
         public event MessageEventHandler OnDataSent, OnDataReceived;
-        public event EventHandler OnOpened, OnClosed, OnDisabled, OnEnabled;
+        public event EventHandler OnOpened, OnClosed;
         /// <summary>
         /// The sender is the A2 added to or removed from the bus.
         /// </summary>
@@ -159,30 +157,9 @@ namespace SyreLix
         }
 
         #region IDevice
-        public IDevice USDInternalCreateInstance(string connection)
-        {
-            return USDInternalCreateInstance(connection, ScanSettings);
-        }
-
         public IDevice USDInternalCreateInstance(string connection, ScanSettings scanSettings)
         {
             return new A2().USDInternalCreateInstance(connection, scanSettings);
-        }
-
-        public string ErrorMessage
-        {
-            get { return mErrorMessage.ToString(); }
-        }
-
-        public void AddErrorMessage(string errMsg, int error, Priority priority)
-        {
-            mErrorMessage.AppendLine(errMsg);
-            OnError?.Invoke(new ErrorMessageEventArgs(this, errMsg, error, priority));
-        }
-
-        public void ClearErrors()
-        {
-            mErrorMessage.Clear();
         }
 
         public int SerialNumber
@@ -204,13 +181,6 @@ namespace SyreLix
         {
             get { return "SEI Bus"; }
         }
-
-        public string SharedBus
-        {
-            get { return Connection; }
-        }
-
-        public bool Enabled { get; set; } = true;
 
         public string Connection
         {
@@ -243,14 +213,6 @@ namespace SyreLix
         public bool IsOpen
         {
             get { return mPort.IsOpen; }
-        }
-
-        public void Reset()
-        {
-            if (!IsOpen)
-                return;
-            mPort.DiscardInBuffer();
-            mPort.DiscardOutBuffer();
         }
 
         public Icon GetIcon()

@@ -68,7 +68,6 @@ namespace SyreLix
 			Value = value;
 			TimeStamp = timeStamp;
 			Source = source;
-			Streamed = streamed;
 			HasInput = hasInput;
 			Input = input;
 			HighResTimeStamp = highResTimeStamp;
@@ -78,7 +77,6 @@ namespace SyreLix
 		public uint Value { get; }
 		public uint TimeStamp { get; }
 		public RegisterChangeSource Source { get; }
-		public bool Streamed { get; }
 		public bool HasInput { get; }
 		public byte Input { get; }
 		public uint HighResTimeStamp { get; }

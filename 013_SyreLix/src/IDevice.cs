@@ -11,36 +11,24 @@ namespace SyreLix
 	{
 		event MessageEventHandler OnDataSent;
 		event MessageEventHandler OnDataReceived;
-		event EventHandler OnOpened;
 		event EventHandler OnClosed;
-		event EventHandler OnDisabled;
-		event EventHandler OnEnabled;
 		event ErrorMessageEventHandler OnError;
 
 		/// <summary>
 		/// Called on a prototype of the device type: probes the connection and returns the device
 		/// found there, or null.
 		/// </summary>
-		IDevice USDInternalCreateInstance(string connection);
 		IDevice USDInternalCreateInstance(string connection, ScanSettings scanSettings);
-
-		string ErrorMessage { get; }
-		void AddErrorMessage(string errMsg, int error, Priority priority);
-		void ClearErrors();
 
 		int SerialNumber { get; }
 		string FirmwareVersion { get; }
 		byte DeviceType { get; }
 		string Product { get; }
-		string SharedBus { get; }
-		bool Enabled { get; set; }
 		string Connection { get; }
 		ScanSettings ScanSettings { get; }
 
-		void Open();
 		void Close();
 		bool IsOpen { get; }
-		void Reset();
 
 		Icon GetIcon();
 		DevicePanel GetPanel();

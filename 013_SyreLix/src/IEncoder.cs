@@ -48,10 +48,6 @@ namespace SyreLix
 	/// </summary>
 	public enum CounterSize
 	{
-		FourBytes = 0,
-		ThreeBytes = 1,
-		TwoBytes = 2,
-		OneByte = 3
 	}
 
 	/// <summary>
@@ -95,86 +91,33 @@ namespace SyreLix
 
 	public interface IEncoderStatus
 	{
-		uint Value { get; }
-		int Value_vb { get; }
-		bool ZeroLatched { get; }
-		bool MatchLatched { get; }
-		bool RolloverLatched { get; }
-		bool RollunderLatched { get; }
-		bool IndexLatched { get; }
-		bool IncreaseLatched { get; }
-		bool DecreaseLatched { get; }
-		bool CounterEnabled { get; }
-		bool CountingUp { get; }
-		bool PowerLoss { get; }
-		bool Signed { get; }
 	}
 
 	public interface IEncoder
 	{
-		event ValueChangeEventHandler OnCountChange;
-		event ValueChangeEventHandler OnStatusChange;
-		event ValueChangeEventHandler OnCapturedCountChange;
 		uint GetCount();
-		int GetCount_vb();
-		uint GetCountWithTimeStamp(out uint timeStamp);
-		int GetCountWithTimeStamp_vb(out int timeStamp);
 		void SetCount(uint count);
-		void SetCount_vb(int count);
 		void ResetCount();
-		uint GetResolution();
-		int GetResolution_vb();
-		void SetResolution(uint resolution);
-		void SetResolution_vb(int resolution);
-		CounterMode GetCounterMode();
 		void SetCounterMode(CounterMode mode);
-		QuadratureMode GetQuadratureMode();
 		void SetQuadratureMode(QuadratureMode mode);
-		IndexConfiguration GetIndexConfiguration();
 		void SetIndexConfiguration(IndexConfiguration indexConfig);
-		CounterSize GetCounterSize();
-		bool GetIndexInvert();
 		void SetIndexInvert(bool indexInvert);
-		bool GetIndexSynchronous();
 		void SetIndexSynchronous(bool indexSynchronous);
-		IEncoderStatus GetStatus();
 		void ClearStatus();
-		uint GetMatch();
-		int GetMatch_vb();
-		void SetMatch(uint match);
-		void SetMatch_vb(int match);
 		uint GetPreset();
-		int GetPreset_vb();
 		void SetPreset(uint preset);
-		void SetPreset_vb(int preset);
-		bool GetCounterEnable();
 		void SetCounterEnable(bool counterEnable);
-		EncoderDirection GetDirection();
 		void SetDirection(EncoderDirection direction);
-		bool GetEnableIndexOnMatch();
-		void SetEnableIndexOnMatch(bool value);
-		bool GetTriggerOnIndex();
 		void SetTriggerOnIndex(bool value);
-		bool GetTriggerOnMatch();
 		void SetTriggerOnMatch(bool value);
-		bool GetTriggerOnRollover();
 		void SetTriggerOnRollover(bool value);
-		bool GetTriggerOnRollunder();
 		void SetTriggerOnRollunder(bool value);
 	}
 
-	/// <summary>
-	/// OnInputChange is raised with RegisterChangeEventArgs.
-	/// </summary>
 	public interface IDigitalIO
 	{
-		event EventHandler OnInputChange;
 		uint GetInput();
-		byte GetInput_vb();
-		uint GetOutput();
-		byte GetOutput_vb();
 		void SetOutput(uint output);
-		void SetOutput_vb(byte output);
 		/// <summary>
 		/// The maximum number of I/O bits.
 		/// </summary>
@@ -183,17 +126,12 @@ namespace SyreLix
 
 	public interface IMotorControl
 	{
-		event EventHandler OnMotorStatusChange;
 		int GetStepsToMove();
 		void SetStepsToMove(int steps);
 		uint GetAcceleration();
-		int GetAcceleration_vb();
 		void SetAcceleration(uint acceleration);
-		void SetAcceleration_vb(int acceleration);
 		uint GetStepRate();
-		int GetStepRate_vb();
 		void SetStepRate(uint stepRate);
-		void SetStepRate_vb(int stepRate);
 		/// <summary>
 		/// A negative jog rate runs backwards.
 		/// </summary>
@@ -210,12 +148,5 @@ namespace SyreLix
 
 	public interface IAnalogToDigital
 	{
-		event EventHandler OnAnalogChange;
-		/// <summary>
-		/// The packed 12-bit sample.
-		/// </summary>
-		ushort GetA2D();
-		ushort GetSamplingFrequency();
-		void SetSamplingFrequency(ushort value);
 	}
 }

@@ -37,7 +37,6 @@ namespace SyreLix
 
         private readonly T7 mParent;
         private readonly List<IDevice> mDevices = new List<IDevice>();
-        private readonly StringBuilder mErrorMessage = new StringBuilder();
         private SerialPortGuard mPort;
         private string mConnection;
         private int mBaudRate = DEFAULT_BAUD_RATE;
@@ -64,8 +63,6 @@ namespace SyreLix
         public event MessageEventHandler OnDataReceived;
         public event EventHandler OnOpened;
         public event EventHandler OnClosed;
-        public event EventHandler OnDisabled;
-        public event EventHandler OnEnabled;
         public event ErrorMessageEventHandler OnError;
 
         /// <summary>
@@ -86,8 +83,6 @@ namespace SyreLix
         public string FirmwareVersion => mFirmwareVersion;
         public byte DeviceType => 0;
         public string Product => PRODUCT;
-        public string SharedBus => Connection;
-        public bool Enabled { get; set; } = true;
         public bool ManagesChildren => mParent == null;
         public IDevice[] Devices => mDevices.ToArray();
         public int DeviceCount => mDevices.Count;
@@ -141,7 +136,7 @@ namespace SyreLix
             int baudRate = BAUD_RATES[(int)baudRateCode];
             if (Transfer(CMD_SETTINGS, 3, (byte)protocol, (byte)baudRateCode) == null)
             {
-                AddErrorMessage("No reply from " + this + " to the comm settings.", 0, Priority.High);
+                AddErrorMessage("No reply from " + this + " to the comm settings.");
                 return false;
             }
             mProtocol = protocol;
@@ -205,14 +200,14 @@ namespace SyreLix
                 if (DeviceCount == 0)
                 {
                     SetPortBaudRate(firstBaudRate);
-                    AddErrorMessage("No T7 found on " + Connection + ".", 0, Priority.High);
+                    AddErrorMessage("No T7 found on " + Connection + ".");
                 }
                 if (!keepPortOpen)
                     mPort.Close();
             }
             catch (Exception ex)
             {
-                AddErrorMessage("Caught exception in Ping() on " + Connection + ": " + ex.Message, 0, Priority.High);
+                AddErrorMessage("Caught exception in Ping() on " + Connection + ": " + ex.Message);
             }
             return DeviceCount > 0;
         }
@@ -322,23 +317,9 @@ namespace SyreLix
             OnClosed?.Invoke(this, EventArgs.Empty);
         }
 
-        public void Reset()
+        private void AddErrorMessage(string errMsg)
         {
-            if (IsOpen)
-                Bus.mPort.DiscardInBuffer();
-        }
-
-        public string ErrorMessage => mErrorMessage.ToString();
-
-        public void AddErrorMessage(string errMsg, int error, Priority priority)
-        {
-            mErrorMessage.AppendLine(errMsg);
-            OnError?.Invoke(new ErrorMessageEventArgs(this, errMsg, error, priority));
-        }
-
-        public void ClearErrors()
-        {
-            mErrorMessage.Clear();
+            OnError?.Invoke(new ErrorMessageEventArgs(this, errMsg, 0, Priority.High));
         }
 
         public override string ToString()
@@ -346,12 +327,9 @@ namespace SyreLix
             return PRODUCT + (mParent == null ? " Bus" : " #" + Address) + " on " + Connection;
         }
 
-        /// <summary>
-        /// A blank placeholder icon.
-        /// </summary>
         public Icon GetIcon()
         {
-            return Icon.FromHandle(new Bitmap(32, 32).GetHicon());
+            return A2.BlankIcon();
         }
 
         public DevicePanel GetPanel()
