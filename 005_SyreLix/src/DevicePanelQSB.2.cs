@@ -384,6 +384,9 @@ namespace SyreLix
 
 				nudPollRateInterval.Value = settings.PollRateInterval;
 				nudRefreshDisplayInterval.Value = settings.RefreshDisplayInterval;
+				// A value the control already holds raises no ValueChanged, so both are applied here.
+				nudPollRateInterval_ValueChanged(null, null);
+				nudRefreshDisplayInterval_ValueChanged(null, null);
 
 				if (settings.OverwriteLogFile)
 				{

@@ -427,6 +427,15 @@ namespace SyreLix
 			MinimumSize = new Size(0, flowLayoutPanel1.Bottom + statusStrip1.Height);
 		}
 
+		protected override void ScaleControl(SizeF factor, BoundsSpecified specified)
+		{
+			// Mono scales no MaximumSize (.NET does), so the flow panel kept its designed limit and cut
+			// off the tabs scaled for Mono's larger font.
+			if (Type.GetType("Mono.Runtime") != null)
+				flowLayoutPanel1.MaximumSize = Size.Round(new SizeF(flowLayoutPanel1.MaximumSize.Width * factor.Width, flowLayoutPanel1.MaximumSize.Height * factor.Height));
+			base.ScaleControl(factor, specified);
+		}
+
 		private void DevicePanelQSB_Resize(object sender, EventArgs e)
 		{
 			// The panel can change size in the middle of a layout, after the status strip was docked,

@@ -776,7 +776,9 @@ namespace SyreLix
 				{
 					if ((mEncoder != null) && optPollCounter.Checked)
 					{
-						mCountRead = mEncoder.GetCount();
+						// The reply's register event stores the count after the last one, which is how
+						// the next refresh sees it changed.
+						mEncoder.GetCount();
 					}
 					if ((mEncoder != null) && optPollStatus.Checked)
 					{

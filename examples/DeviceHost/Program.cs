@@ -15,6 +15,10 @@ namespace DeviceHost
 
 		HostForm()
 		{
+			// Scaled to the font as the panels are (a designer's form does the same), so they fit under Mono's wider font.
+			SuspendLayout();
+			AutoScaleDimensions = new System.Drawing.SizeF(6F, 13F);
+			AutoScaleMode = AutoScaleMode.Font;
 			Text = "SyreLix Device Host";
 			Width = DevicePanel.DEFAULT_WIDTH + 40;
 			Height = 800;
@@ -27,7 +31,9 @@ namespace DeviceHost
 				}));
 				mDeviceManager.Initialize(false);
 			};
-			FormClosing += (s, e) => mDeviceManager.Shutdown();
+			// Each panel is closed first, so it saves its settings as it does when its device goes away.
+			FormClosing += (s, e) => { foreach (DevicePanel panel in mPanels.Controls) panel.Close(); mDeviceManager.Shutdown(); };
+			ResumeLayout(false);
 		}
 
 		void AddPanel(IDevice device)
