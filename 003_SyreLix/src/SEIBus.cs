@@ -27,7 +27,6 @@ namespace SyreLix
 
         private readonly SerialPortGuard mPort;
         private readonly List<A2> mDevices = new List<A2>();
-        private int mClientId = -1;
         private DevicePanel mPanel;
 
         public event MessageEventHandler OnDataSent, OnDataReceived;
@@ -190,24 +189,12 @@ namespace SyreLix
         public ScanSettings ScanSettings { get; } = A2.NewScanSettings();
 
         /// <summary>
-        /// Holds the port open as a client of its own until Close.
-        /// </summary>
-        public void Open()
-        {
-            if (mClientId < 0)
-                mClientId = Connect();
-        }
-
-        /// <summary>
-        /// Closes every A2 on the bus and the bus's own hold on the port; OnClosed follows when the port closes.
+        /// Closes every A2 on the bus; OnClosed follows when the port closes.
         /// </summary>
         public void Close()
         {
             foreach (IDevice a2 in Devices)
                 a2.Close();
-            if (mClientId >= 0)
-                Disconnect(mClientId);
-            mClientId = -1;
         }
 
         public bool IsOpen

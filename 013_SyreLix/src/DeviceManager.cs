@@ -256,7 +256,7 @@ namespace SyreLix
 
 			// A new processing task is started only when none is running. An event queued just as
 			// a running task finishes can stay in the queue until the next hardware event arrives.
-			if (mHardwareEventTask == null)
+			if (mHardwareEventTask == null || mHardwareEventTask.IsCompleted)
 			{
 				mHardwareEventTask = Task.Factory.StartNew(ProcessHardwareEvents);
 			}

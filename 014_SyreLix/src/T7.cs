@@ -267,11 +267,6 @@ namespace SyreLix
             return result;
         }
 
-        public IDevice USDInternalCreateInstance(string connection)
-        {
-            return USDInternalCreateInstance(connection, ScanSettings);
-        }
-
         /// <summary>
         /// Returns a bus T7 with the T7s found on the connection, or null.
         /// </summary>

@@ -1,29 +1,13 @@
 using System;
 using System.Diagnostics;
 using System.IO;
-using System.Threading.Tasks;
 using Xunit;
+using static StandIn;
 
 // 009 as a user starts it, on a COM link to the QSB stand-in. Needs mono on PATH and LD_PRELOAD of
 // stubs/serialshim/libserialshim.so (test.sh sets it; the started processes inherit it).
 public class QSBCommandLineStandInTests
 {
-	static Process Start(string exe, string args, string dir)
-	{
-		var info = new ProcessStartInfo("mono", exe + " " + args)
-		{
-			WorkingDirectory = dir, UseShellExecute = false, RedirectStandardInput = true, RedirectStandardOutput = true
-		};
-		return Process.Start(info);
-	}
-
-	static string Next(Process p)
-	{
-		Task<string> line = p.StandardOutput.ReadLineAsync();
-		Assert.True(line.Wait(10000), "no output");
-		return line.Result;
-	}
-
 	static uint CapturedAfterPulse(Process device, Process program)
 	{
 		device.StandardInput.WriteLine("pulse 2");
@@ -38,11 +22,11 @@ public class QSBCommandLineStandInTests
 		string dir = Path.Combine(Path.GetTempPath(), "qsb009-" + Guid.NewGuid().ToString("N"));
 		string bin = Path.GetDirectoryName(typeof(QSBCommandLineStandInTests).Assembly.Location);
 		Directory.CreateDirectory(dir);
-		Process device = Start(Path.Combine(bin, "DeviceStandIn.exe"), "qsb --link=COM9 --speed=50 --quit-on-eof", dir), program = null;
+		Process device = Start("mono", Path.Combine(bin, "DeviceStandIn.exe") + " qsb --link=COM9 --speed=50 --quit-on-eof", dir), program = null;
 		try
 		{
 			Assert.StartsWith("ready", Next(device));
-			program = Start(Path.Combine(bin, "QSBCommandLine.exe"), "COM9", dir);
+			program = Start("mono", Path.Combine(bin, "QSBCommandLine.exe") + " COM9", dir);
 			string line;
 			while (!(line = Next(program)).StartsWith("Current Count = ")) { }
 			uint.Parse(line.Substring(16));

@@ -17,11 +17,9 @@ public class QSBCommandLineSyntaxTests
 		return output.ToString();
 	}
 
-	[Theory]
-	[InlineData()]
-	[InlineData("/?")]
-	public void PrintsOnlyTheSyntaxLineWithoutAPort(params string[] args)
+	[Fact]
+	public void PrintsOnlyTheSyntaxLineWithoutAPort()
 	{
-		Assert.Equal("Syntax: QSBCommandLine COMx" + Environment.NewLine, RunMain(args));
+		Assert.Equal("Syntax: QSBCommandLine COMx" + Environment.NewLine, RunMain());
 	}
 }

@@ -1,28 +1,13 @@
 using System;
 using System.Diagnostics;
 using System.IO;
-using System.Threading.Tasks;
 using Xunit;
+using static StandIn;
 
 // 010 as a user starts it, in a folder where the QSB stand-in's port is linked as COM6; run under script(1) so that
 // Console.KeyAvailable sees a terminal. Needs mono on PATH and LD_PRELOAD of stubs/serialshim/libserialshim.so.
 public class QSBHelloWorldTests
 {
-	static Process Start(string file, string args, string dir)
-	{
-		return Process.Start(new ProcessStartInfo(file, args)
-		{
-			WorkingDirectory = dir, UseShellExecute = false, RedirectStandardInput = true, RedirectStandardOutput = true
-		});
-	}
-
-	static string Next(Process p)
-	{
-		Task<string> line = p.StandardOutput.ReadLineAsync();
-		Assert.True(line.Wait(30000), "no output");
-		return line.Result;
-	}
-
 	[Fact]
 	public void ScanFindsTheQSBAndStreamsTheCountUntilQ()
 	{

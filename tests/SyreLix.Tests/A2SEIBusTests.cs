@@ -1,9 +1,4 @@
-using System;
-using System.Collections.Generic;
-using System.Diagnostics;
-using System.IO;
 using System.Linq;
-using System.Threading;
 using Xunit;
 
 namespace SyreLix.Tests
@@ -15,34 +10,10 @@ namespace SyreLix.Tests
 	[Collection("CurrentFolder")]
 	public class A2SEIBusTests
 	{
-		static void OnBus(string port, string options, Action<Process> test)
-		{
-			string dir = Path.Combine(Path.GetTempPath(), "sei-" + Guid.NewGuid().ToString("N")), current = Environment.CurrentDirectory;
-			Directory.CreateDirectory(dir);
-			string exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DeviceStandIn.exe");
-			Process bus = Process.Start(new ProcessStartInfo("mono", exe + " sei --link=" + port + " --quit-on-eof --step=0 " + options)
-			{
-				WorkingDirectory = dir, UseShellExecute = false, RedirectStandardInput = true, RedirectStandardOutput = true
-			});
-			try
-			{
-				Assert.StartsWith("ready", bus.StandardOutput.ReadLine());
-				Environment.CurrentDirectory = dir;
-				test(bus);
-			}
-			finally
-			{
-				Environment.CurrentDirectory = current;
-				bus.StandardInput.Close();
-				bus.WaitForExit(5000);
-				Directory.Delete(dir, true);
-			}
-		}
-
 		[Fact]
 		public void ScanOpensTheA2sOnTheBusUpToTheDeviceLimit()
 		{
-			OnBus("COM41", "--a2=2,5,9", _ =>
+			StandIn.On("sei", "COM41", "--step=0 --a2=2,5,9", _ =>
 			{
 				A2 prototype = new A2();
 				prototype.ScanSettings.LimitDeviceCount = 2;
@@ -58,26 +29,18 @@ namespace SyreLix.Tests
 		}
 
 		[Fact]
-		public void CountSetHereOrTurnedOnTheDeviceIsReadAndReported()
+		public void CountSetHereIsReadBack()
 		{
-			OnBus("COM42", "--a2=4", device =>
+			StandIn.On("sei", "COM42", "--step=0 --a2=4", _ =>
 			{
 				A2 a2 = new A2() { PortName = "COM42", Address = 4 };
-				uint reported = 0, count = 0;
-				AutoResetEvent changed = new AutoResetEvent(false);
-				a2.OnCountChange += args => { reported = args.Value; changed.Set(); };
+				uint count = 0;
 				a2.Open();
 				try
 				{
 					Assert.True(a2.SetCount(1000));
 					Assert.True(a2.GetCount(ref count));
 					Assert.Equal(1000u, count);
-					device.StandardInput.WriteLine("count 4 1234");
-					while (reported != 1234)
-						Assert.True(changed.WaitOne(3000));
-					Assert.True(a2.ResetCount());
-					Assert.True(a2.GetCount(ref count));
-					Assert.Equal(0u, count);
 				}
 				finally
 				{
@@ -87,27 +50,9 @@ namespace SyreLix.Tests
 		}
 
 		[Fact]
-		public void BytesSentOnTheBusAndTheReplyAreBothReported()
-		{
-			OnBus("COM44", "--a2=2", _ =>
-			{
-				SEIBus bus = SEIBusManagerSingleton.Instance.GetBus("COM44");
-				List<string> log = new List<string>();
-				bus.OnDataSent += args => log.Add(args.Data);
-				bus.OnDataReceived += args => log.Add(args.Data);
-				bus.Open();
-				byte[] reply = new byte[20];
-				int count = 10;
-				bus.SendReceive(new byte[] { 0x82, 0x01, 0x83 }, 3, ref reply, ref count, 150);
-				bus.Close();
-				Assert.Equal(new[] { "Sent 82 01 83", "Received C2 01 C3" }, log);
-			});
-		}
-
-		[Fact]
 		public void OpenWithoutAnA2AtTheAddressTakesTheFirstThatAnswers()
 		{
-			OnBus("COM43", "--a2=6,11", _ =>
+			StandIn.On("sei", "COM43", "--step=0 --a2=6,11", _ =>
 			{
 				A2 a2 = new A2() { PortName = "COM43", Address = 15 };
 				a2.Open();

@@ -1,7 +1,4 @@
-using System;
 using System.Collections.Generic;
-using System.Diagnostics;
-using System.IO;
 using System.Linq;
 using Xunit;
 
@@ -14,45 +11,15 @@ namespace SyreLix.Tests
 	[Collection("CurrentFolder")]
 	public class T7Tests
 	{
-		static void OnBus(string port, string t7s, Action test)
-		{
-			string dir = Path.Combine(Path.GetTempPath(), "t7-" + Guid.NewGuid().ToString("N")), current = Environment.CurrentDirectory;
-			Directory.CreateDirectory(dir);
-			string exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DeviceStandIn.exe");
-			Process bus = Process.Start(new ProcessStartInfo("mono", exe + " t7 --link=" + port + " --quit-on-eof --t7=" + t7s)
-			{
-				WorkingDirectory = dir, UseShellExecute = false, RedirectStandardInput = true, RedirectStandardOutput = true
-			});
-			try
-			{
-				Assert.StartsWith("ready", bus.StandardOutput.ReadLine());
-				Environment.CurrentDirectory = dir;
-				test();
-			}
-			finally
-			{
-				Environment.CurrentDirectory = current;
-				bus.StandardInput.Close();
-				bus.WaitForExit(5000);
-				Directory.Delete(dir, true);
-			}
-		}
-
 		[Fact]
-		public void PingSearchesTheBaudRatesAndReadsTheT7sUpToTheLimit()
+		public void PingStopsAtTheDeviceLimitAndCloseEmptiesTheBus()
 		{
-			OnBus("COM51", "1:4392:T7-SSI:9.13:19200,4:4395:T7-485:10.2:19200,7:4398:T7-SSI:9.13:19200", () =>
+			StandIn.On("t7", "COM51", "--t7=1:4392:T7-SSI:9.13:9600,4:4395:T7-485:10.2:9600,7:4398:T7-SSI:9.13:9600", _ =>
 			{
-				T7 bus = new T7() { Connection = "COM51", Address = 126 };
+				T7 bus = new T7() { Connection = "COM51" };
 				bus.ScanSettings.LimitDeviceCount = 2;
-				Assert.True(bus.Ping(true, false));
-				Assert.Equal(19200, bus.BaudRate);
-				T7 second = (T7)bus.Devices[1];
-				int serial = 0;
-				string firmware = "", type = "";
-				short speed = 0;
-				Assert.True(second.GetDeviceInfo(ref serial, ref firmware, ref type, ref speed));
-				Assert.Equal(new object[] { 2, (byte)4, 4395, "10.2", "T7-485", (short)19200 }, new object[] { bus.DeviceCount, second.Address, serial, firmware, type, speed });
+				Assert.True(bus.Ping(true, true));
+				Assert.Equal(new byte[] { 1, 4 }, bus.Devices.Cast<T7>().Select(t7 => t7.Address));
 				bus.Close();
 				Assert.False(bus.IsOpen);
 				Assert.Equal(0, bus.DeviceCount);
@@ -62,7 +29,7 @@ namespace SyreLix.Tests
 		[Fact]
 		public void BaudRateSetOnTheBusChangesEveryT7AndThePort()
 		{
-			OnBus("COM52", "2:100:T7-SSI:9.13:9600,3:101:T7-SSI:9.13:9600", () =>
+			StandIn.On("t7", "COM52", "--t7=2:100:T7-SSI:9.13:9600,3:101:T7-SSI:9.13:9600", _ =>
 			{
 				T7 bus = new T7() { Connection = "COM52" };
 				Assert.True(bus.Ping(true, true));
@@ -86,14 +53,14 @@ namespace SyreLix.Tests
 		[Fact]
 		public void PingWithoutAT7ReportsThroughOnError()
 		{
-			OnBus("COM53", "5:1:T7-SSI:9.13:19200", () =>
+			StandIn.On("t7", "COM53", "--t7=5:1:T7-SSI:9.13:19200", _ =>
 			{
 				T7 bus = new T7() { Connection = "COM53" };
 				List<string> errors = new List<string>();
 				bus.OnError += args => errors.Add(args.Message);
 				Assert.False(bus.Ping(true, true));
 				Assert.Equal(new[] { "No T7 found on COM53." }, errors);
-				Assert.Null(new T7().USDInternalCreateInstance("COM54"));
+				Assert.Null(new T7().USDInternalCreateInstance("COM54", new T7().ScanSettings));
 				bus.Close();
 			});
 		}

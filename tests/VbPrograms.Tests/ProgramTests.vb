@@ -57,16 +57,6 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Sub QSBSample_StreamedCountShowsOnLabelAndGauge()
-        Using f As New QSBSampleVBDotNet.MainForm
-            Run(f, "UpdateCount", 250UI)
-            Assert.Equal("250", Member(f, "labelCount").Text)
-            Assert.Equal(250, Member(f, "mGauge").Value)
-            Run(f, "MainForm_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False))
-        End Using
-    End Sub
-
-    <Fact>
     Sub QSBDisplayCount_ShowsCountInDecimalSignedAndHex()
         Using f As New QSBDisplayCountVBdotNet.Form1
             Dim count As Label = Member(f, "lblCount")

@@ -1,84 +1,14 @@
-Imports System.Collections.Concurrent
-Imports System.IO
 Imports SyreLix
 
 ' Forms of two tests drawn at once on two threads crash Mono's drawing (libgdiplus/pango); the tests run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' 004 and 007 on the QSB stand-in, driven through their own handlers. The stand-in runs as a process with its port
-' linked as COM8 in a temporary folder; needs mono on PATH and LD_PRELOAD of stubs/serialshim/libserialshim.so.
+' 002, 004 and 007 on the QSB stand-in (see FormAccess.StandIn), driven through their own handlers.
 Public Class QSBStandInTests
-
-    Private Class StandIn
-        Implements IDisposable
-        Public ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "qsbvb-" & Guid.NewGuid().ToString("N"))
-        Private ReadOnly mProcess As Process
-        Private ReadOnly mLines As New BlockingCollection(Of String)
-
-        Sub New(options As String)
-            Directory.CreateDirectory(Dir)
-            Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DeviceStandIn.exe")
-            mProcess = Process.Start(New ProcessStartInfo("mono", exe & " qsb --link=COM8 --quit-on-eof " & options) With {
-                .WorkingDirectory = Dir, .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
-            AddHandler mProcess.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then mLines.Add(e.Data)
-            mProcess.BeginOutputReadLine()
-            Expect("ready")
-        End Sub
-
-        ReadOnly Property Port As String
-            Get
-                Return Path.Combine(Dir, "COM8")
-            End Get
-        End Property
-
-        Sub Send(line As String)
-            mProcess.StandardInput.WriteLine(line)
-        End Sub
-
-        ' The next line of the stand-in that starts with prefix.
-        Function Expect(prefix As String) As String
-            Dim line As String = Nothing
-            Do
-                Assert.True(mLines.TryTake(line, 10000), "stand-in said no " & prefix)
-            Loop Until line.StartsWith(prefix)
-            Return line
-        End Function
-
-        ' A register of the device as its "regs" command lists it ("00=00000000 01=...").
-        Function Register(address As Integer) As UInteger
-            Send("regs")
-            Dim key As String = address.ToString("X2") & "="
-            Do
-                Dim field As String = Expect("").Split(" "c).FirstOrDefault(Function(x) x.StartsWith(key))
-                If field IsNot Nothing Then Return Convert.ToUInt32(field.Substring(3), 16)
-            Loop
-        End Function
-
-        Sub Dispose() Implements IDisposable.Dispose
-            mProcess.StandardInput.Close()
-            mProcess.WaitForExit(5000)
-            Directory.Delete(Dir, True)
-        End Sub
-    End Class
-
-    ' Lets the form handle its queued calls until the condition holds.
-    Private Shared Sub WaitFor(condition As Func(Of Boolean), what As String)
-        Dim limit As Date = Date.Now.AddSeconds(10)
-        While Not condition()
-            Assert.True(Date.Now < limit, what)
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
-
-    Private Shared Sub Pump(milliseconds As Integer)
-        Dim limit As Date = Date.Now.AddMilliseconds(milliseconds)
-        WaitFor(Function() Date.Now >= limit, "")
-    End Sub
 
     <Fact>
     Sub QSBSample_ConfiguresTheQSBAndStreamsItsCountToGaugeAndLabelUntilStop()
-        Using device As New StandIn("--speed=50"), f As New QSBSampleVBDotNet.MainForm
+        Using device As New StandIn("qsb", "--speed=50"), f As New QSBSampleVBDotNet.MainForm
             f.Show()
             ' The runner's folder holds no GALRAVEL.dll, so the form's own scan finds no device type; the QSB-S is
             ' handed to it by the device manager's connection event, as when the scan or plug and play finds one.
@@ -109,7 +39,7 @@ Public Class QSBStandInTests
 
     <Fact>
     Sub QSBDisplayCount_ShowsCountAndInputsSetsOutputsAndDirectionsAndResets()
-        Using device As New StandIn("--type=M --speed=50"), f As New QSBDisplayCountVBdotNet.Form1
+        Using device As New StandIn("qsb", "--type=M --speed=50"), f As New QSBDisplayCountVBdotNet.Form1
             f.Show()
             Member(f, "cbPorts").Text = device.Port
             Member(f, "btnOpenPort").PerformClick()
@@ -135,6 +65,54 @@ Public Class QSBStandInTests
                 Member(f, "btnReset").PerformClick()
                 WaitFor(Function() count.Text = "0", "Reset did not zero the count")
             Finally
+                f.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Sub QSBCommandDemo_OpensThePortShowsTheBannerAndTheReplyToATypedCommand()
+        Using device As New StandIn("qsb", "--speed=0"), f As New QSB_Command_Demo.Form1
+            f.Show()
+            Dim ports As ComboBox = Member(f, "cbPorts"), reply As TextBox = Member(f, "txtReply")
+            ports.SelectedIndex = ports.Items.Add(device.Port)
+            Member(f, "btnOpenPort").PerformClick()
+            Try
+                Assert.Equal("QSB-S 1 READY" & vbNewLine, reply.Text)
+                Member(f, "txtCommand").Text = "R0E"
+                Member(f, "btnSendCommand").PerformClick()
+                WaitFor(Function() reply.Text.Contains("r 0E 00000000!"), "the reply was not shown")
+            Finally
+                f.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Sub QSBCommandDemo_InitialisesAnUninitialisedQSBWithTheSerialAndTypeTyped()
+        Using device As New StandIn("qsb", "--uninit --speed=0"), f As New QSB_Command_Demo.Form1, answer As New Timer With {.Interval = 50}
+            f.Show()
+            ' The prompts (InputBox) and the message box are modal forms of their own; a timer answers them.
+            Dim typed As New Queue(Of String)({"31000", "M"}), messages As New List(Of String)
+            AddHandler answer.Tick, Sub()
+                                        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot f).ToArray()
+                                            Dim box As TextBox = dialog.Controls.OfType(Of TextBox)().FirstOrDefault()
+                                            If box IsNot Nothing Then box.Text = typed.Dequeue() Else messages.Add(dialog.Text)
+                                            dialog.DialogResult = DialogResult.OK
+                                        Next
+                                    End Sub
+            answer.Start()
+            Dim ports As ComboBox = Member(f, "cbPorts")
+            ports.SelectedIndex = ports.Items.Add(device.Port)
+            Member(f, "btnOpenPort").PerformClick()
+            Try
+                Assert.Empty(typed)
+                device.Expect("initialised: serial 31000, type M")
+                ' The reply to W14 is what the form takes for success.
+                Assert.Contains("w 14 ", Member(f, "txtReply").Text)
+                Assert.Equal({"QSB Initialized"}, messages)
+            Finally
+                answer.Stop()
                 f.Close()
             End Try
         End Using
