@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Drawing;
 using System.IO.Ports;
 using System.Runtime.InteropServices;
@@ -8,14 +9,15 @@ namespace SyreLix
 {
     /// <summary>
     /// An A2 encoder at an address 0..15 on an SEI bus (frames in SEIBus). While open it reads its count every
-    /// PollInterval ms (0 stops polling); a changed count is reported through OnCountChange of every A2 on the same
-    /// bus, args.Device telling which A2 it was, so one handler on one A2 follows the whole bus.
+    /// PollInterval ms (0 stops polling); a changed count is reported once to each handler on OnCountChange of any open
+    /// A2, on every bus, args.Device telling which A2 it was, so one handler on one A2 follows every encoder.
     /// </summary>
     [ClassInterface(ClassInterfaceType.AutoDual)]
     public class A2 : ISEIDevice
     {
         public const string PRODUCT = "A2";
         private const int MAX_ADDRESS = 15;
+        private static readonly List<A2> sOpenDevices = new List<A2>();
 
         private SEIBus mBus;
         private string mPortName;
@@ -90,8 +92,12 @@ namespace SyreLix
                     known = true;
                     last = count;
                     DevicePropertyEventArgs args = new DevicePropertyEventArgs(this, count);
-                    foreach (A2 a2 in mBus.Devices)
-                        a2.OnCountChange?.Invoke(args);
+                    HashSet<Delegate> handlers = new HashSet<Delegate>();
+                    lock (sOpenDevices)
+                        foreach (A2 a2 in sOpenDevices)
+                            handlers.UnionWith(a2.OnCountChange?.GetInvocationList() ?? new Delegate[0]);
+                    foreach (DevicePropertyEventHandler handler in handlers)
+                        handler(args);
                 }
             }
         }
@@ -218,6 +224,7 @@ namespace SyreLix
             mFirmwareVersion = info[4] + "." + info[5];
             mClientId = id;
             mBus.Add(this);
+            lock (sOpenDevices) sOpenDevices.Add(this);
             object polling = mPolling = new object();
             new Thread(() => Poll(polling)) { IsBackground = true, Name = ToString() + " Poll" }.Start();
         }
@@ -229,6 +236,7 @@ namespace SyreLix
             int id = mClientId;
             mClientId = -1;
             mPolling = null;
+            lock (sOpenDevices) sOpenDevices.Remove(this);
             mBus.Remove(this);
             mBus.Disconnect(id);
             OnClosed?.Invoke(this, EventArgs.Empty);

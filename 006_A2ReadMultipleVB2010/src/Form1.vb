@@ -123,7 +123,7 @@ Public Class Form1
 
             txtLogFileName.Text = Me.DeviceSettings.LogFileName
             ' The device list was cleared above, so the poll-interval handler fired by this line
-            ' finds no devices to update.
+            ' finds no devices to update; each A2 listed below takes the interval shown.
             nudPollInterval.Value = Me.DeviceSettings.PollInterval
             nudSamplesToCollect.Value = Me.DeviceSettings.SamplesToCollect
             ' This reads the field directly. It is already created by the DeviceSettings getter
@@ -187,6 +187,7 @@ Public Class Form1
 
                     ' Other handlers cast Tag back to A2 to set counts and poll intervals.
                     lv.Tag = myA2
+                    myA2.PollInterval = nudPollInterval.Value
 
                     ' Set up to receive count change event from A2 at base address
                     ' Check for base address so only one event handler set up

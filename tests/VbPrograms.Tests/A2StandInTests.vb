@@ -33,7 +33,7 @@ Public Class A2StandInTests
         Using device As New StandIn("sei", "--a2=3,7 --step=0"), f As A2ReadMultipleVB2010.Form1 = Runtime.Serialization.FormatterServices.GetUninitializedObject(t)
             f.A2DeviceType = New A2
             t.GetConstructor(Type.EmptyTypes).Invoke(f, Nothing)
-            f.DeviceSettings = New A2ReadMultipleVB2010.DeviceSettings With {.SelectedPorts = "COM8"}
+            f.DeviceSettings = New A2ReadMultipleVB2010.DeviceSettings With {.SelectedPorts = "COM8", .PollInterval = 50}
             Member(f.DeviceManager, "mDeviceTypes").Add(f.A2DeviceType)
             f.Show()
             device.EnterFolder()
@@ -43,6 +43,7 @@ Public Class A2StandInTests
                 Dim list As ListView = Member(f, "lvDevices")
                 WaitFor(Function() list.Items.Count = 2, "the scan did not list the two A2s")
                 Pump(500)   ' each connection event rebuilds the list
+                Assert.Equal(50, CType(list.Items(1).Tag, A2).PollInterval)   ' the saved interval, not A2's default
                 ' A scale factor of 0.5 typed for the A2 at address 3 halves its count, shown to the factor's decimals.
                 list.Items(0).Selected = True
                 Member(f, "nudScaleFactor").Value = 0.5D
@@ -63,6 +64,7 @@ Public Class A2StandInTests
                 Assert.Equal("Record" & vbTab & "<Enter Description> Value" & vbTab & "<Enter Description> Value" & vbTab & "TimeStamp" & vbTab & "TimeDifference", lines(0))
                 Assert.Matches("^1\t50\d\t0\t", lines(1))
                 Assert.StartsWith("2" & vbTab, lines(2))
+                Assert.NotEqual(lines(1).Split(vbTab)(1), lines(2).Split(vbTab)(1))   ' each change is logged once
             Finally
                 f.DeviceManager.Shutdown()
                 IO.File.Delete(file)
