@@ -23,10 +23,12 @@ mkdir -p TestResults
 status=0
 shim="$PWD/stubs/serialshim/libserialshim.so"
 [ -f "$shim" ] || shim=
+# The panels' settings files go to a folder of the run's own (Linux sets no AppData).
+rm -rf TestResults/AppData
 for t in $TESTS; do
 	xml="TestResults/$(basename "$t" .dll).xml"
 	rm -f "$xml"
-	LD_PRELOAD="$shim" MONO_IOMAP=all \
+	LD_PRELOAD="$shim" MONO_IOMAP=all AppData="$PWD/TestResults/AppData" \
 		timeout 900 mono "$RUNNER" "$t" -noshadow -parallel none -xml "$xml" || status=1
 done
 python3 - <<'PY'

@@ -476,6 +476,8 @@ namespace SyreLix
 				settings.ShowDial = chkDisplayDialGauge.Checked;
 				settings.ShowIO = chkDisplayIO.Checked;
 				settings.ShowConfiguration = chkDisplayConfigurationTab.Checked;
+				settings.PollRateInterval = (uint)nudPollRateInterval.Value;
+				settings.RefreshDisplayInterval = (uint)nudRefreshDisplayInterval.Value;
 
 				// Without a parent, the location is saved as the origin and the size as the
 				// control's own size.

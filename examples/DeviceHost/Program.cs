@@ -31,8 +31,8 @@ namespace DeviceHost
 				}));
 				mDeviceManager.Initialize(false);
 			};
-			// Each panel is closed first, so it saves its settings as it does when its device goes away.
-			FormClosing += (s, e) => { foreach (DevicePanel panel in mPanels.Controls) panel.Close(); mDeviceManager.Shutdown(); };
+			// The devices close first, then their panels, the order in which each panel saves its settings when its device goes away.
+			FormClosing += (s, e) => { mDeviceManager.Shutdown(); foreach (DevicePanel panel in mPanels.Controls) panel.Close(); };
 			ResumeLayout(false);
 		}
 

@@ -90,6 +90,23 @@ namespace SyreLix.Tests
 		}
 
 		[Fact]
+		public void QSBPanelSavesAndLoadsItsPollAndRefreshIntervals()
+		{
+			OnQSBPanel("--serial=31048", (device, panel) =>
+			{
+				NumericUpDown poll = panel.Get<NumericUpDown>("nudPollRateInterval"), refresh = panel.Get<NumericUpDown>("nudRefreshDisplayInterval");
+				poll.Value = 250;
+				refresh.Value = 40;
+				panel.Call("SaveSettings");
+				poll.Value = 100;
+				refresh.Value = 20;
+				panel.Call("LoadSettings");
+				Assert.Equal(250, poll.Value);
+				Assert.Equal(40, refresh.Value);
+			});
+		}
+
+		[Fact]
 		public void QSBMotorTabStartsAMoveOfTheStepsShownAndTheStatusFollows()
 		{
 			OnQSBPanel("--type=M --serial=31046", (device, panel) =>
