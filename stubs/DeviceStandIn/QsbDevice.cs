@@ -2,6 +2,8 @@
 // A DTR rise (or Command 0) restarts it: streams stop and 50 ms later the banner "QSB-S 1 READY!" (or "QSB Initialize!"
 // while the version register holds no serial number) is sent. Requests R/W/S + 2 hex register (+ 1-8 hex value) end
 // with CR or LF; replies are letter, register, value (and timestamp) with spaces, '!', CR and LF as register 0x15 says.
+// A count stream (S0E) sends the count at most every Interval (0x0C) ms once it moved by Threshold (0x0B) counts; with a
+// Threshold of 0 it sends it every Interval ms whether it moved or not (every PACE ms when the Interval is 0 too).
 // Options: --type=S|D|M|I --serial=N --uninit --firmware=N --speed=CYCLES_PER_S --toggle=BIT:MS --trace
 // Stdin: speed X | stop | in BIT 0|1 | pulse BIT | regs
 using System;
@@ -15,6 +17,7 @@ sealed class QsbDevice : Device
 	const int IO = 0x01, IOConfig = 0x02, Mode0 = 0x03, Mode1 = 0x04, Captured = 0x05, Status = 0x06, Latch = 0x07,
 		Preset = 0x08, Clear = 0x09, Load = 0x0A, Threshold = 0x0B, Interval = 0x0C, TimeStamp = 0x0D, Count = 0x0E,
 		StepRate = 0x0F, StepsToMove = 0x11, JogRate = 0x12, MotorStatus = 0x13, Version = 0x14, Format = 0x15, Cmd = 0x16;
+	const int PACE = 100;           // ms between count lines streamed with threshold 0 and interval 0
 	readonly uint[] reg = new uint[256];
 	readonly bool[] streaming = new bool[256];
 	readonly uint[] sent = new uint[256];
@@ -197,10 +200,10 @@ sealed class QsbDevice : Device
 			toggleAt = now;
 			SetInput(toggleBit, (inputs >> toggleBit & 1) == 0);
 		}
-		// Streams send new values: the count at most every max(interval, 1) ms once it moved by max(threshold, 1);
+		// Streams send new values: the count as the header says (interval 0 and threshold 1 or more: every 1 ms at most);
 		// IO, status and motor status when they change; the captured count when it is captured (SetInput).
-		if (streaming[Count] && now - sentAt >= Math.Max(reg[Interval], 1) &&
-			Math.Abs((long)reg[Count] - sent[Count]) >= Math.Max(reg[Threshold], 1))
+		if (streaming[Count] && now - sentAt >= (reg[Interval] > 0 ? reg[Interval] : reg[Threshold] == 0 ? PACE : 1) &&
+			Math.Abs((long)reg[Count] - sent[Count]) >= reg[Threshold])
 		{
 			sentAt = now;
 			Reply('s', Count);
