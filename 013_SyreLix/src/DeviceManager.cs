@@ -155,23 +155,32 @@ namespace SyreLix
 			DeviceList = deviceList;
 
 			//Setup our listeners
+			System.Globalization.CultureInfo callerCulture = Thread.CurrentThread.CurrentCulture;
 			try
 			{
 				ManagementScope msScope = new ManagementScope(@"root\CIMV2") { Options = { EnablePrivileges = true } };
 
 				// The invariant culture keeps the 0.5 second polling interval written with a dot
-				// in the WQL text, whatever the user's locale.
+				// in the WQL text, whatever the user's locale; the caller's culture comes back below.
 				Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture;
 				// WMI is polled every half second for USB controller device instances being
 				// created, deleted or modified.
 				WqlEventQuery query = new WqlEventQuery("select * from __InstanceOperationEvent " + "within " + Convert.ToString(0.5, System.Globalization.CultureInfo.InvariantCulture) + " where TargetInstance ISA 'Win32_USBControllerdevice'");
 				mEventWatcher = new ManagementEventWatcher(msScope, query);
 				mEventWatcher.EventArrived += new EventArrivedEventHandler(mEventWatcher_EventArrived);
+				// Hardware events are compared against a port snapshot, so one is taken here when
+				// GetPortNames has not taken one yet (a scan of given ports takes none).
+				if (mPorts == null)
+					GetPortNames();
 				mEventWatcher.Start();
 			}
 			catch (Exception ex)
 			{
 				MessageBox.Show("Caught exception in Initialize() Registering for plug and play events: Exception Message = " + ex.Message + Resources.DeviceManager_Initialize_ + ex.InnerException, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error);
+			}
+			finally
+			{
+				Thread.CurrentThread.CurrentCulture = callerCulture;
 			}
 
 			//Load other Device Types
@@ -251,14 +260,17 @@ namespace SyreLix
 		/// <param name="e"></param>
 		private void mEventWatcher_EventArrived(object sender, EventArrivedEventArgs e)
 		{
-			//Process event
-			mHardwareEventQueue.Enqueue(e);
-
-			// A new processing task is started only when none is running. An event queued just as
-			// a running task finishes can stay in the queue until the next hardware event arrives.
-			if (mHardwareEventTask == null || mHardwareEventTask.IsCompleted)
+			lock (mHardwareEventQueueLock)
 			{
-				mHardwareEventTask = Task.Factory.StartNew(ProcessHardwareEvents);
+				//Process event
+				mHardwareEventQueue.Enqueue(e);
+
+				// A new processing task is started only when none is running. The running task
+				// clears its reference under this lock once the queue is empty.
+				if (mHardwareEventTask == null || mHardwareEventTask.IsCompleted)
+				{
+					mHardwareEventTask = Task.Factory.StartNew(ProcessHardwareEvents);
+				}
 			}
 		}
 
@@ -307,9 +319,7 @@ namespace SyreLix
 									var rPorts  = currentPorts.Except(mPorts);
 									var aPorts  = mPorts.Except(currentPorts);
 
-									// mPorts must already hold a snapshot here; if GetPortNames
-									// was never called, Except receives null and the event is lost
-									// to the exception.
+									// mPorts holds the snapshot taken by GetPortNames or Initialize.
 									mPorts = currentPorts;
 
 									foreach (var port in aPorts)
@@ -330,14 +340,13 @@ namespace SyreLix
 						e.NewEvent.Dispose();
 						bo?.Dispose();
 					}
+
+					// Clearing the task reference under the lock lets the next arriving event start a
+					// fresh processing task.
+					IsProcessingHardwareEvent = false;
+					mHardwareEventTask = null;
 				}
-
-				IsProcessingHardwareEvent = false;
 			}
-
-			// Clearing the task reference lets the next arriving event start a fresh processing
-			// task.
-			mHardwareEventTask = null;
 		}
 
 		private bool IsProcessingHardwareEvent { get; set; } = false;
@@ -431,7 +440,7 @@ namespace SyreLix
                 lock (mDeviceListLock)
                 {
                     mDevices.Remove(device);
-                    OnConnectionChanged(new DeviceConnectionEventArgs(device, device.Connection, false, GetNumberDevicesOnBus(device.Connection)));
+                    OnConnectionChanged?.Invoke(new DeviceConnectionEventArgs(device, device.Connection, false, GetNumberDevicesOnBus(device.Connection)));
                 }
             }
         }
@@ -461,9 +470,9 @@ namespace SyreLix
                                 device.OnClosed -= device_OnClosed;
                                 device.Close();
 
-								// The count sent with the event excludes the device being removed.
-								// Example: if three devices share COM4, closing one reports 2.
-								i = mDevices.Where(other => other.Connection == device.Connection && other != device).Count();
+								// The count sent with the event excludes the devices removed so far.
+								// Example: if three devices share COM4, the events report 2, 1, 0.
+								i = mDevices.Where(other => other.Connection == device.Connection && !devicesToRemove.Contains(other)).Count();
 								OnConnectionChanged(new DeviceConnectionEventArgs(device, connection, false, i));
 							}
 						}
@@ -630,17 +639,18 @@ namespace SyreLix
 			// Each scan gets its own cancellation source, and CancelScan and the plug-and-play
 			// path act on this same source.
 			mCancellationTokenSource = new CancellationTokenSource();
+			CancellationToken ct = mCancellationTokenSource.Token;
 
 			//Performs a plug and play scan. This is done asynchronously when isAsync is set.
 			Task scanTask;
             if (isAsync)
             {
                 scanTask = Task.Factory.StartNew(() => {
-                    this.PerformScan(portsToScan, deviceTypeFilterStrings, deviceList);
+                    this.PerformScan(portsToScan, deviceTypeFilterStrings, deviceList, ct);
                 });
             } else
             {
-                PerformScan(portsToScan, deviceTypeFilterStrings, deviceList);
+                PerformScan(portsToScan, deviceTypeFilterStrings, deviceList, ct);
             }
 			// When the scan runs in the background, this count is taken before the scan finishes
 			// and is usually 0. The final result arrives through OnScanComplete.
@@ -648,7 +658,7 @@ namespace SyreLix
 			return deviceCount;
 		}
 
-		private void PerformScan(string[] portsToScan, string[] deviceTypeFilterStrings, List<IDevice> deviceList)
+		private void PerformScan(string[] portsToScan, string[] deviceTypeFilterStrings, List<IDevice> deviceList, CancellationToken ct)
 		{
 			//Get all the ports
 			var allPorts = (portsToScan != null) ? portsToScan.OrderBy(name => name) : GetPortNames().OrderBy(name => name);
@@ -674,7 +684,7 @@ namespace SyreLix
 
 					PostStatusUpdate("Scanning for devices on " + strPort + "...", Priority.System);
 
-					var newDevice = ScanForDeviceOnConnection(strPort, deviceTypeFilterStrings, deviceList, mCancellationTokenSource.Token);
+					var newDevice = ScanForDeviceOnConnection(strPort, deviceTypeFilterStrings, deviceList, ct);
 
 					if (newDevice != null)
 					{
@@ -708,9 +718,9 @@ namespace SyreLix
 						}
 					}
 
-					// Cancellation is checked only between ports, so the port currently being
-					// probed finishes first.
-					if (mCancellationTokenSource.Token.IsCancellationRequested)
+					// Cancellation of this scan's own source is checked only between ports, so
+					// the port currently being probed finishes first.
+					if (ct.IsCancellationRequested)
 					{
 						break;
 					}
@@ -721,7 +731,7 @@ namespace SyreLix
 				}
 			}
 
-			PostStatusUpdate("Scan " + (mCancellationTokenSource.Token.IsCancellationRequested ? "canceled" : "complete") + ".", Priority.System);
+			PostStatusUpdate("Scan " + (ct.IsCancellationRequested ? "canceled" : "complete") + ".", Priority.System);
 
 			OnScanComplete?.Invoke(this, new EventArgs());
 		}
