@@ -86,11 +86,13 @@ namespace SyreLix
         private void DevicePanelSEI_OnDeviceClosing(object sender, EventArgs e)
         {
             // A new delegate with the same target and method compares equal, so these remove the
-            // handlers added in DevicePanelSEI_Load.
+            // handlers added in DevicePanelSEI_Load and by the log check boxes.
             mSEIBus.OnOpened -= new EventHandler(mSEIBus_OnOpened);
             mSEIBus.OnClosed -= new EventHandler(mSEIBus_OnClosed);
             mSEIBus.OnDeviceAdded -= new EventHandler(mSEIBus_OnDeviceAdded);
             mSEIBus.OnDeviceRemoved -= new EventHandler(mSEIBus_OnDeviceRemoved);
+            mSEIBus.OnDataSent -= new MessageEventHandler(mSEIBus_OnDataSent);
+            mSEIBus.OnDataReceived -= new MessageEventHandler(mSEIBus_OnDataReceived);
         }
 
         private void flowLayoutPanel1_Resize(object sender, EventArgs e)
@@ -182,24 +184,24 @@ namespace SyreLix
         {
             // The sender is cast to IDevice, so these events must be raised with the device as the
             // sender.
-            mLogMessages.Enqueue(new MessageEventArgs((IDevice)sender, "Device removed."));
+            lock (mLogMessages) mLogMessages.Enqueue(new MessageEventArgs((IDevice)sender, "Device removed."));
             UpdateDeviceCount();
         }
 
         private void mSEIBus_OnDeviceAdded(object sender, EventArgs e)
         {
-            mLogMessages.Enqueue(new MessageEventArgs((IDevice)sender, "Device added."));
+            lock (mLogMessages) mLogMessages.Enqueue(new MessageEventArgs((IDevice)sender, "Device added."));
             UpdateDeviceCount();
         }
 
         private void mSEIBus_OnDataReceived(MessageEventArgs args)
         {
-            mLogMessages.Enqueue(args);
+            lock (mLogMessages) mLogMessages.Enqueue(args);
         }
 
         private void mSEIBus_OnDataSent(MessageEventArgs args)
         {
-            mLogMessages.Enqueue(args);
+            lock (mLogMessages) mLogMessages.Enqueue(args);
         }
 
         private void chkLogOutgoing_CheckedChanged(object sender, EventArgs e)
@@ -276,7 +278,7 @@ namespace SyreLix
         private void Log(string message)
         {
             MessageEventArgs args = new MessageEventArgs(this.mDevice, message);
-            mLogMessages.Enqueue(args);
+            lock (mLogMessages) mLogMessages.Enqueue(args);
         }
 
         /// <summary>
@@ -297,7 +299,8 @@ namespace SyreLix
                 {
                     while (mLogMessages.Count > 0)
                     {
-                        MessageEventArgs e = mLogMessages.Dequeue();
+                        MessageEventArgs e;
+                        lock (mLogMessages) e = mLogMessages.Dequeue();
 
                         if (e != null)
                         {
@@ -402,19 +405,18 @@ namespace SyreLix
                         }
 
                         fileWriter.Flush();
+                        Log("Saved activity log to file: " + saveFileDialog.FileName);
                     }
                     catch (Exception ex)
                     {
-                        // Write failures are logged, and the stream is still flushed and closed
-                        // below.
+                        // Write failures are logged instead of the save, and the stream is still
+                        // flushed and closed below.
                         Log("Caught exception saving activity data to file:" + ex.ToString());
                     }
 
                     fileStream.Flush();
                     fileStream.Close();
                 }
-
-                Log("Saved activity log to file: " + saveFileDialog.FileName);
             }
 
             if (!this.InvokeRequired)

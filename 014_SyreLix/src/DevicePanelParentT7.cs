@@ -163,14 +163,14 @@ namespace SyreLix
         {
             // The sender is cast to IDevice, so the event's sender must be a device; its serial
             // number becomes the row's Serial No.
-            mLogMessages.Enqueue(new MessageEventArgs((IDevice)sender, "Device added."));
+            lock (mLogMessages) mLogMessages.Enqueue(new MessageEventArgs((IDevice)sender, "Device added."));
 
             UpdateDeviceCount();
         }
 
         private void DevicePanelParentT7_OnDeviceRemoved(object sender, EventArgs e)
         {
-            mLogMessages.Enqueue(new MessageEventArgs((IDevice)sender, "Device removed."));
+            lock (mLogMessages) mLogMessages.Enqueue(new MessageEventArgs((IDevice)sender, "Device removed."));
 
             UpdateDeviceCount();
         }
@@ -367,7 +367,7 @@ namespace SyreLix
 
         private void DevicePanelParentT7_OnDataSent(MessageEventArgs args)
         {
-            mLogMessages.Enqueue(args);
+            lock (mLogMessages) mLogMessages.Enqueue(args);
         }
 
         /// <summary>
@@ -399,7 +399,7 @@ namespace SyreLix
         /// <param name="args">Incoming message from device.</param>
         private void DevicePanelParentT7_OnDataReceived(MessageEventArgs args)
         {
-            mLogMessages.Enqueue(args);
+            lock (mLogMessages) mLogMessages.Enqueue(args);
         }
 
         /// <summary>
@@ -411,7 +411,7 @@ namespace SyreLix
             // Panel messages carry the panel's own device, so they show that device's serial
             // number in the list.
             MessageEventArgs args = new MessageEventArgs ( mDevice, message );
-            mLogMessages.Enqueue(args);
+            lock (mLogMessages) mLogMessages.Enqueue(args);
         }
 
         /// <summary>
@@ -450,7 +450,8 @@ namespace SyreLix
                     // per message.
                     while (mLogMessages.Count > 0)
                     {
-                        MessageEventArgs args = mLogMessages.Dequeue();
+                        MessageEventArgs args;
+                        lock (mLogMessages) args = mLogMessages.Dequeue();
 
                         // Null entries are skipped, so they never add or update a row.
                         if ( args != null )
@@ -567,8 +568,8 @@ namespace SyreLix
                     Cursor = Cursors.WaitCursor; // Just to show we are accessing the drive.
 
                 Stream fileStream;
-                // OpenFile returns null when no file name was chosen. The write is then skipped,
-                // but the "saved" message is still logged.
+                // OpenFile returns null when no file name was chosen. The write and the "saved"
+                // message are then skipped.
                 if ((fileStream = saveFileDialog.OpenFile()) != null)
                 {
                     StreamWriter sw = new StreamWriter(fileStream);
@@ -585,6 +586,7 @@ namespace SyreLix
                             sw.WriteLine(item.SubItems[0].Text + "," + item.SubItems[1].Text + "," + item.SubItems[2].Text + "," + item.SubItems[3].Text);
                         }
                         sw.Flush();
+                        Log("Saved activity log to file: " + saveFileDialog.FileName);
                     }
                     catch (Exception ex)
                     {
@@ -595,8 +597,6 @@ namespace SyreLix
                     fileStream.Flush();
                     fileStream.Close();
                 }
-
-                Log("Saved activity log to file: " + saveFileDialog.FileName);
             }
 
             // The cursor is reset whether or not the dialog was confirmed.
