@@ -65,9 +65,10 @@ namespace SyreLix
                     // the serializer cannot create it.
                     XmlTypeMapping mapping = importer.ImportTypeMapping(classTypeOf, null, null);
                     XmlSerializer xmlSerializer = new XmlSerializer(mapping);
-                    TextReader reader = new StreamReader(filename);
-                    dps = (DevicePanelSettings)(xmlSerializer.Deserialize(reader));
-                    reader.Close();
+                    using (TextReader reader = new StreamReader(filename))
+                    {
+                        dps = (DevicePanelSettings)(xmlSerializer.Deserialize(reader));
+                    }
                 }
             }
             catch (FileNotFoundException ex)
@@ -113,9 +114,10 @@ namespace SyreLix
                     XmlTypeMapping mapping = importer.ImportTypeMapping(GetType(), null, null);
                     XmlSerializer xmlSerializer = new XmlSerializer(mapping);
                     // An existing file with the same name is overwritten.
-                    TextWriter writer = new StreamWriter(filename);
-                    xmlSerializer.Serialize(writer, this);
-                    writer.Close();
+                    using (TextWriter writer = new StreamWriter(filename))
+                    {
+                        xmlSerializer.Serialize(writer, this);
+                    }
                     result = true;
 		        }
                 catch (FileNotFoundException ex)

@@ -1,4 +1,7 @@
+using System;
 using System.Collections.Generic;
+using System.Drawing;
+using System.IO;
 using System.Linq;
 using Xunit;
 
@@ -63,6 +66,23 @@ namespace SyreLix.Tests
 				Assert.Null(new T7().USDInternalCreateInstance("COM54", new T7().ScanSettings));
 				bus.Close();
 			});
+		}
+
+		// The panel's settings file (under %AppData%, which test.sh sets) is read back as saved; one that no
+		// longer reads is not held open, so it can be written again.
+		[Fact]
+		public void PanelSettingsReadBackAsSavedAndABadFileStaysWritable()
+		{
+			T7 bus = new T7() { Connection = "COM55" };
+			Assert.True(new DevicePanelSettingsParentT7() { ShowActivityLog = false, WindowSize = new Size(500, 400) }.XmlWrite(bus));
+			DevicePanelSettingsParentT7 settings = DevicePanelSettingsParentT7.XmlRead(bus);
+			Assert.False(settings.ShowActivityLog);
+			Assert.Equal(new Size(500, 400), settings.WindowSize);
+
+			string file = Environment.GetEnvironmentVariable("AppData") + "\\Contoso Motion\\DeviceExplorer\\T7\\" + bus + ".xml";
+			File.WriteAllText(file, "<DevicePanelSettingsT7 />");
+			Assert.True(DevicePanelSettingsParentT7.XmlRead(bus).ShowActivityLog);
+			File.WriteAllText(file, "");
 		}
 	}
 }
