@@ -160,7 +160,10 @@ namespace SyreLix
 
         public bool IsConnected(int iClientID) 
         {
-            return this.m_Clients.Exists(new Predicate<int>(delegate(int i) { return (i == iClientID); }));
+            lock (m_thisLock)
+            {
+                return this.m_Clients.Exists(new Predicate<int>(delegate(int i) { return (i == iClientID); }));
+            }
         }
 
         private static bool MatchID(int iListItem, int iClient) 
@@ -499,9 +502,9 @@ namespace SyreLix
                 catch (Exception ex)
                 {
 
-                    // On any exception the message text is returned in place of a reply, so
-                    // callers see it as an ordinary string.
-                    retString = ex.Message;
+                    // On any exception the reply stays empty, as when nothing arrives, and
+                    // LastError holds the message.
+                    mLastError = ex.Message;
 
                 }
 

@@ -66,5 +66,13 @@ namespace SyreLix.Tests
 			Assert.Equal(1200, SerialPortGuard.GetNextBaudRate(460800));
 			Assert.Throws<Exception>(() => SerialPortGuard.GetBaudRateCode(1234));
 		}
+
+		[Fact]
+		public void StringExchangeOnAClosedPortGivesNoReplyAndKeepsTheError()
+		{
+			SerialPortGuard port = new SerialPortGuard("COM59", 9600);
+			Assert.Equal("", port.SendReceive("?", "\r"));
+			Assert.False(string.IsNullOrEmpty(port.LastError()));
+		}
 	}
 }
