@@ -58,11 +58,11 @@ namespace SyreLix
 
         public void Add(T c)
         {
-            if (IsFull)     // make sure there's room in the Queue
-                throw new Exception("DataQueue Overflow.");
-            
             lock(mQueueLock)
             {                
+                if (IsFull)     // make sure there's room in the Queue
+                    throw new Exception("DataQueue Overflow.");
+
                 mSize++;    // increment the size              
                 mQueue[mHead++] = c;    // add the byte
 
