@@ -244,7 +244,6 @@ namespace SyreLix {
       mCommandIndex = 0;
       mKeepThreadRunning = false;
       mThreadedListener = null;
-      Connection = portName;
       // One flag per register address, indexed by the Register value, so the array length must
       // follow EnumCount.
       mStreamingRegisters = new bool[(int)Register.EnumCount];
@@ -254,6 +253,8 @@ namespace SyreLix {
       mDeviceType = GENERIC_QSB_TYPE;
       mBaudRate = baudRate;
       InitCOM();
+      // Set once the port object exists, so the port takes the name.
+      Connection = portName;
       mEnabled = true;
     }
     #endregion Constructors

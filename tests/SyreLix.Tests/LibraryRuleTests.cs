@@ -34,6 +34,14 @@ namespace SyreLix.Tests
 		}
 
 		[Fact]
+		public void PortGivenToTheConstructorIsTheConnection()
+		{
+			QSB_S qsb = new QSB_S("COM7");
+			Assert.Equal("COM7", qsb.Connection);
+			Assert.Equal("QSB-S on COM7", qsb.ToString());
+		}
+
+		[Fact]
 		public void DataQueueWrapsAroundAndKeepsOrder()
 		{
 			DataQueue<char> queue = new DataQueue<char>(4);
