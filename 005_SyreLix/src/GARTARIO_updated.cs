@@ -286,12 +286,13 @@ namespace SyreLix
         /// </summary>
         public event EventHandler OnAnalogChange
         {
-            // Each add attaches the forwarding handler to OnRegisterValueChanged once more and
-            // asks again for the ReadEncoder register to be streamed. The number of attachments
-            // therefore follows the number of adds, and each remove detaches one.
+            // Each add asks again for the ReadEncoder register to be streamed. The forwarding
+            // handler is attached to OnRegisterValueChanged once, whatever the number of adds,
+            // and detached with the last subscriber.
             add
             {
                 AnalogChangeEvent += value;
+                OnRegisterValueChanged -= QSBDigitalIO_OnRegisterValueChanged;
                 OnRegisterValueChanged += QSBDigitalIO_OnRegisterValueChanged;
                 // The analog reading is carried in the ReadEncoder register on this model.
                 // Streaming that register is what makes register-change events arrive at all.
@@ -302,7 +303,8 @@ namespace SyreLix
                 AnalogChangeEvent -= value;
                 // This only detaches handlers. The streaming request made in add is not withdrawn
                 // here.
-                OnRegisterValueChanged -= QSBDigitalIO_OnRegisterValueChanged;
+                if (AnalogChangeEvent == null)
+                    OnRegisterValueChanged -= QSBDigitalIO_OnRegisterValueChanged;
             }
         }
 

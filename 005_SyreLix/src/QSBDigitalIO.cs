@@ -32,23 +32,23 @@ namespace SyreLix
         private EventHandler IOChangeEvent;
 
         /// <summary>
-        /// Each add also subscribes to the device's register events and starts streaming the
-        /// DigitalIO register, so every subscriber adds another device handler.
+        /// Each add also starts streaming the DigitalIO register; the device handler is attached
+        /// once, whatever the number of subscribers, and detached with the last of them.
         /// </summary>
         public event EventHandler OnInputChange
         {
             add
             {
                 this.IOChangeEvent += value;
+                mQSB.OnRegisterValueChanged -= new RegisterChangeEventHandler(QSBDigitalIO_OnRegisterValueChanged);
                 mQSB.OnRegisterValueChanged += new RegisterChangeEventHandler(QSBDigitalIO_OnRegisterValueChanged);
                 mQSB.StreamRegister(QSB.StreamableRegister.DigitalIO);
             }
             remove
             {
                 this.IOChangeEvent -= value;
-                // Removing builds a new delegate for the same method, so it takes off one matching
-                // registration.
-                mQSB.OnRegisterValueChanged -= new RegisterChangeEventHandler(QSBDigitalIO_OnRegisterValueChanged);
+                if (IOChangeEvent == null)
+                    mQSB.OnRegisterValueChanged -= new RegisterChangeEventHandler(QSBDigitalIO_OnRegisterValueChanged);
             }
         }
 

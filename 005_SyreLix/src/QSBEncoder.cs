@@ -86,21 +86,20 @@ namespace SyreLix
             add
             {
                 CountChangeEvent += value;
-                // The counter is shared by all four events: the device handler is attached once,
-                // when it is zero, and the counter goes no higher than one.
+                // The counter, shared by all four events, counts their subscribers: the device
+                // handler is attached when it leaves zero.
                 if (mRegisterValueChangeCounter == 0)
                 {
                     mQSB.OnRegisterValueChanged += new RegisterChangeEventHandler(QSBEncoder_OnRegisterValueChanged);
-                    mRegisterValueChangeCounter++;
                 }
+                mRegisterValueChangeCounter++;
                 // Streaming is requested on every add, even when the handler is already attached.
                 mQSB.StreamRegister(QSB.StreamableRegister.ReadEncoder);
             }
             remove
             {
                 CountChangeEvent -= value;
-                // Since the counter never exceeds one, removing any one event detaches the shared
-                // handler for all of them.
+                // The shared handler is detached with the last subscriber of the four events.
                 if (mRegisterValueChangeCounter > 0)
                     mRegisterValueChangeCounter--;
                 if (mRegisterValueChangeCounter == 0)
@@ -156,8 +155,8 @@ namespace SyreLix
                 if (mRegisterValueChangeCounter == 0)
                 {
                     mQSB.OnRegisterValueChanged += new RegisterChangeEventHandler(QSBEncoder_OnRegisterValueChanged);
-                    mRegisterValueChangeCounter++;
                 }
+                mRegisterValueChangeCounter++;
                 mQSB.StreamRegister(QSB.StreamableRegister.EncoderStatus);
             }
             remove
@@ -184,8 +183,8 @@ namespace SyreLix
                 if (mRegisterValueChangeCounter == 0)
                 {
                     mQSB.OnRegisterValueChanged += new RegisterChangeEventHandler(QSBEncoder_OnRegisterValueChanged);
-                    mRegisterValueChangeCounter++;
                 }
+                mRegisterValueChangeCounter++;
                 mQSB.StreamRegister(QSB.StreamableRegister.CapturedEncoder);
             }
             remove
@@ -212,8 +211,8 @@ namespace SyreLix
                 if (mRegisterValueChangeCounter == 0)
                 {
                     mQSB.OnRegisterValueChanged += new RegisterChangeEventHandler(QSBEncoder_OnRegisterValueChanged);
-                    mRegisterValueChangeCounter++;
                 }
+                mRegisterValueChangeCounter++;
                 mQSB.StreamRegister(QSB.StreamableRegister.ReadEncoder);
             }
             remove

@@ -24,14 +24,16 @@ namespace SyreLix
             add
             {
                 MotorStatusChange += value;
-                // Every add attaches another device handler, so with n subscribers each event
-                // reaches them n times.
+                // The device handler is attached once, whatever the number of subscribers, and
+                // detached with the last of them.
+                mQSB.OnRegisterValueChanged -= new RegisterChangeEventHandler(mQSB_OnRegisterValueChanged);
                 mQSB.OnRegisterValueChanged += new RegisterChangeEventHandler(mQSB_OnRegisterValueChanged);
             }
             remove
             {
                 MotorStatusChange -= value;
-                mQSB.OnRegisterValueChanged -= new RegisterChangeEventHandler(mQSB_OnRegisterValueChanged);
+                if (MotorStatusChange == null)
+                    mQSB.OnRegisterValueChanged -= new RegisterChangeEventHandler(mQSB_OnRegisterValueChanged);
             }
         }
 
