@@ -447,9 +447,8 @@ namespace SyreLix
 
         public bool GetCounterEnable()
         {
-            // Returns true when bit 2 is set, which SetCounterEnable and SetEncoderConfiguration
-            // use to mean disabled.
-            return ((mQSB.ReadRegister(QSB.Register.CounterMode1) & 0x04) == 0x04);
+            // Bit 2 set means disabled, as SetCounterEnable and SetEncoderConfiguration write it.
+            return ((mQSB.ReadRegister(QSB.Register.CounterMode1) & 0x04) == 0);
         }
 
         public void SetCounterEnable(bool counterEnable)

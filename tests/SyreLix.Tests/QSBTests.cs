@@ -73,5 +73,17 @@ namespace SyreLix.Tests
 				StandIn.WaitFor(() => counts > before + 2, "count changes stopped");
 			});
 		}
+
+		[Fact]
+		public void CounterEnableReadsBackAsSet()
+		{
+			On<QSB_S>("--speed=0", (device, qsb) =>
+			{
+				qsb.SetCounterEnable(false);
+				Assert.False(qsb.GetCounterEnable());
+				qsb.SetCounterEnable(true);
+				Assert.True(qsb.GetCounterEnable());
+			});
+		}
 	}
 }
