@@ -156,7 +156,17 @@ namespace SyreLix
 		//---------------------------------------------
 		private void btnResetCount_Click(object sender, System.EventArgs e)
 		{
-			mEncoder.ResetCount();
+			if (mEncoder != null)
+			{
+				try
+				{
+					mEncoder.ResetCount();
+				}
+				catch (System.Exception ex)
+				{
+					Log("Caught exception calling ResetCount(): " + ex);
+				}
+			}
 		}
 		//---------------------------------------------
 		private void optClockAndDirection_CheckedChanged(object sender, System.EventArgs e)

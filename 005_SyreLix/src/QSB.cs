@@ -520,7 +520,7 @@ namespace SyreLix {
 
         if (result & transferToInputBuffer)
         {
-          lock (mInputQueue)
+          lock (mInputQueueLock)
           {
             String data = mSerialPort.ReadExisting();
             if (data.Length > 0)
@@ -695,7 +695,7 @@ namespace SyreLix {
       Transaction result = null;
       try
       {
-        lock (mInputQueue)
+        lock (mInputQueueLock)
         {
           while (mInputQueue.Length > 0)
           {
@@ -751,6 +751,11 @@ namespace SyreLix {
       }
       catch (Exception ex)
       {
+        // An invalid line is dropped with the command buffer, so it is neither returned nor
+        // parsed again with the next line.
+        result = null;
+        mCommandIndex = 0;
+        Array.Clear(mCommandBuffer, 0, MAX_COMMAND_REPLY_LENGTH);
         PostError("Caught exception in GetNextCommand(): " + ex.Message);
       }
 
@@ -994,7 +999,7 @@ namespace SyreLix {
     {
       try
       {
-        lock (mInputQueue)
+        lock (mInputQueueLock)
         {
           while (mInputQueue.Length > 0)
           {
@@ -1050,7 +1055,7 @@ namespace SyreLix {
           // port for Ping and the direct reads to take.
           if (mKeepThreadRunning)
           {
-            lock (mInputQueue)
+            lock (mInputQueueLock)
             {
               String data = mSerialPort.ReadExisting();
               if (data.Length > 0)
