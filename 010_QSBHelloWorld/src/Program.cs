@@ -13,7 +13,11 @@ namespace QSB_HelloWorld
 
         private static SyreLix.DeviceManager mDeviceManager;
         private static SyreLix.QSB_S mQSB;
-        static double mPreviousTimeStamp = 0;
+        /// <summary>
+        /// Not a number until the first sample, which has no previous one and so sets neither the
+        /// minimum nor the maximum.
+        /// </summary>
+        static double mPreviousTimeStamp = double.NaN;
         static System.Diagnostics.Stopwatch mStopwatch = new System.Diagnostics.Stopwatch();
         /// <summary>
         /// Starts at the largest long so the first measured difference always replaces it.
@@ -84,8 +88,6 @@ namespace QSB_HelloWorld
         private static void mQSB_OnRegisterValueChanged(object sender, SyreLix.RegisterChangeEventArgs args)
         {
             var tCurrentTimestamp = GetMilliseconds();
-            // The first sample is measured against a previous stamp of zero, so its difference is
-            // the full Stopwatch reading and usually sets the maximum.
             var tSampleTime = tCurrentTimestamp - mPreviousTimeStamp;
             if (mMinTimeDiff > tSampleTime)
                 mMinTimeDiff = tSampleTime;
@@ -94,9 +96,8 @@ namespace QSB_HelloWorld
 
             Console.Write(String.Format("{0}, {1:F0}, {2:F4}, {3:F4}, {4:F4}                  \r", args.Value, args.TimeStamp, tSampleTime, mMinTimeDiff, mMaxTimeDiff));
 
-            // The stamp is taken after the console write, so the measured gap excludes the time
-            // spent printing this sample.
-            mPreviousTimeStamp = GetMilliseconds();
+            // The gap runs from this sample's arrival to the next one's.
+            mPreviousTimeStamp = tCurrentTimestamp;
         }
 
         static double GetMicroseconds()

@@ -1,5 +1,6 @@
 using System;
 using System.Diagnostics;
+using System.Globalization;
 using System.IO;
 using Xunit;
 using static StandIn;
@@ -26,13 +27,19 @@ public class QSBHelloWorldTests
 			// Lines "count, time stamp, ms since the last, min, max"; the stand-in's encoder moves.
 			uint? first = null;
 			uint last = 0;
+			double max = 0;
 			for (int i = 0; i < 20; i++)
 			{
 				string[] f = Next(program).Split(',');
 				if (f.Length == 5 && uint.TryParse(f[0], out last))
+				{
 					first = first ?? last;
+					max = double.Parse(f[4], CultureInfo.InvariantCulture);
+				}
 			}
 			Assert.True(last > first, first + " -> " + last);
+			// The longest gap is one between samples (the stand-in's 100 ms), none from before the first.
+			Assert.True(max < 2000, "max " + max);
 			program.StandardInput.Write("q");
 			program.StandardInput.Flush();
 			while (!Next(program).Contains("Shutting down...")) { }
