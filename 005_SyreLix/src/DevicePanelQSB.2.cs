@@ -692,9 +692,9 @@ namespace SyreLix
 					mCountReadDifference = (int)mCountRead - (int)mLastCountRead;
 					mTimeReadDifference = mTimeRead - mLastTimeRead;
 
-					// Converts the high resolution timestamp difference to milliseconds at
-					// 3.255208e-05 ms per tick, so 30720 ticks gives about 1.0 ms. Math.Abs keeps
-					// the interval positive even when the timestamp wraps.
+					// Converts the timestamp difference to minutes at 3.255208e-05 (1/30720) minutes
+					// per tick of 1/512 s, so 30720 ticks give 1.0 minute. Math.Abs keeps the
+					// interval positive even when the timestamp wraps.
 					double milliSeconds = Math.Abs(mTimeReadDifference) * 3.255208e-05f;
 
 					// read in the difference in counts
@@ -704,7 +704,7 @@ namespace SyreLix
 					// avoids dividing by zero.
 					if ((mPresetValue > 0) && (milliSeconds > 0))
 					{
-						// calculate the counter revolutions per second
+						// calculate the counter revolutions per minute
 						mSpeed = (countReadDifference / mPresetValue) / (milliSeconds);
 					}
 					// check for the logging background worker being busy
@@ -832,7 +832,7 @@ namespace SyreLix
 
 					if ((mPresetValue > 0) && (milliSeconds > 0))
 					{
-						// calculate the counter revolutions per second
+						// calculate the counter revolutions per minute
 						mSpeed = (countReadDifference / mPresetValue) / (milliSeconds);
 
 						aGauge1.Value = (float)mSpeed;
