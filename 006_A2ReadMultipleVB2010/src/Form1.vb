@@ -112,8 +112,8 @@ Public Class Form1
         '       1) Add the A2 to the ListView
         '       2) Add a column to the ListView for the encoder count
         Try
-            ' Any exception stops filling the list at that device. Finally always restores the
-            ' cursor.
+            ' Any exception stops filling the list at that device and is shown in the status bar.
+            ' Finally always restores the cursor.
             Cursor = Cursors.WaitCursor
 
             ' First clean up any existing ListView entries
@@ -173,7 +173,7 @@ Public Class Form1
 
                     Dim pos As UInt32
                     myA2.GetCount(pos)
-                    Dim count As Integer = pos
+                    Dim count As Long = pos
                     ' For example, a count of 1000 with a factor of 0.5 gives 500.
                     Dim ScaledValue As Double = count * tDeviceInfo.ScaleFactor
                     ' Subitem indices 1 to 3 must stay in step with COL_DESCRIPTION,
@@ -208,7 +208,8 @@ Public Class Form1
                 End If
 
             Next Device
-        Catch
+        Catch ex As Exception
+            Log("Caught exception refreshing the A2 list: " & ex.Message)
         Finally
             Cursor = Cursors.Default
         End Try
@@ -278,10 +279,9 @@ Public Class Form1
     ''' </summary>
     Private Sub LogData(ByVal timeStamp As DateTime)
         If mLoggingData Then
-            ' The sample that reaches mSamplesToCollect does not end logging. The next count
-            ' change takes the Else branch, and only then are buttons restored and auto-save run.
-            ' For example, with 1000 to collect, samples 0 to 999 are filled, and the 1001st event
-            ' finishes.
+            ' The sample that reaches mSamplesToCollect ends logging through the Else branch, which
+            ' restores the buttons and runs auto-save. For example, with 1000 to collect, samples 0
+            ' to 999 are filled, and the 1000th event finishes.
             If mSamplesCollected < mSamplesToCollect And Not mDataLoggingCancelled Then
                 If mSamplesCollected = 0 Then
                     mDataStartTime = DateTime.Now
@@ -296,6 +296,7 @@ Public Class Form1
                 Next j
                 mSamplesCollected += 1
                 lblSamplesCollected.Text = mSamplesCollected.ToString
+                If mSamplesCollected >= mSamplesToCollect Then LogData(timeStamp)
             Else
                 mLoggingData = False
                 btnStartLogging.Enabled = True
@@ -353,13 +354,12 @@ Public Class Form1
             DeviceManager.Shutdown()
             DeviceManager = Nothing
         End If
-        ' Settings entry i is overwritten from list row i, so the saved order follows the
-        ' ListView.
+        ' Each list row updates the settings entry of its key, which RefreshA2List made, so the
+        ' entries of devices not connected now are kept.
         For i As Integer = 0 To lvDevices.Items.Count - 1
-            Me.DeviceSettings.Devices(i) = New DeviceInfo
-            Me.DeviceSettings.Devices(i).Key = lvDevices.Items(i).SubItems(0).Text
-            Me.DeviceSettings.Devices(i).Description = lvDevices.Items(i).SubItems(1).Text
-            Me.DeviceSettings.Devices(i).ScaleFactor = CDbl(lvDevices.Items(i).SubItems(3).Text)
+            Dim info As DeviceInfo = Me.DeviceSettings.GetDeviceInfo(lvDevices.Items(i).SubItems(0).Text)
+            info.Description = lvDevices.Items(i).SubItems(1).Text
+            info.ScaleFactor = CDbl(lvDevices.Items(i).SubItems(3).Text)
         Next
         Me.DeviceSettings.SelectedPorts = GetSelectedPorts()
         Me.DeviceSettings.DeviceLimitCount = nudDeviceLimit.Value
@@ -449,8 +449,7 @@ Public Class Form1
 
         ' Dimension variables
         Dim linesRead As Long
-        ' Rows are read while linesRead <= maxLines, so up to maxLines + 1 rows appear. For
-        ' example, 1000 gives 1001.
+        ' Rows are read while linesRead < maxLines, so up to maxLines rows appear.
         Dim maxLines As Long = nudMaxDataLogEntries.Value
         Dim LineFromFile As String
         Dim StringArray() As String
@@ -461,10 +460,11 @@ Public Class Form1
         lvDataLog.Items.Clear()
 
         ' Read the data from the file and add it to the listview 
+        Dim myFile As System.IO.StreamReader = Nothing
         Try
 
             ' Open the file to be read
-            Dim myFile As New System.IO.StreamReader(txtLogFileName.Text)
+            myFile = New System.IO.StreamReader(txtLogFileName.Text)
 
             ' Define variable and read column headers
             Dim tempText As String
@@ -504,7 +504,7 @@ Public Class Form1
             LineFromFile = myFile.ReadLine()
 
             ' While there is something to process, continue
-            While FirstLine And LineFromFile IsNot Nothing And linesRead <= maxLines
+            While FirstLine And LineFromFile IsNot Nothing And linesRead < maxLines
 
                 ' Increment lines read
                 linesRead += 1
@@ -522,21 +522,23 @@ Public Class Form1
                     End If
                 Next
 
-                ' Raise flag if header not found when expected
-                If FirstLine = False Then
-                    Log("Error reading " & txtLogFileName.Text & ", invalid file format.")
-                End If
-
                 ' Get the next record
                 LineFromFile = myFile.ReadLine()
 
             End While
+
+            ' Raise flag if header not found when expected
+            If FirstLine = False Then
+                Log("Error reading " & txtLogFileName.Text & ", invalid file format.")
+            End If
 
             ' Close file
             myFile.Close()
 
         Catch ex As Exception
             Log("Caught exception reading data log file to listview: " & ex.ToString)
+        Finally
+            If myFile IsNot Nothing Then myFile.Close()
         End Try
 
     End Sub
@@ -615,6 +617,7 @@ Public Class Form1
         Log("Saving collected samples to file...")
         ' This repaints the status text before the file write holds the UI thread.
         Refresh()
+        Dim logFile As System.IO.StreamWriter = Nothing
         Try
             ' Initialize the variables
             Dim LastTime As DateTime
@@ -622,7 +625,7 @@ Public Class Form1
 
             Dim tFileExists As Boolean = System.IO.File.Exists(txtLogFileName.Text)
             ' The second argument is append mode, which is the opposite of the overwrite option.
-            Dim logFile As New System.IO.StreamWriter(txtLogFileName.Text, Not optOverwriteLogFile.Checked)
+            logFile = New System.IO.StreamWriter(txtLogFileName.Text, Not optOverwriteLogFile.Checked)
             Dim j As Integer
             Dim i As Long
 
@@ -652,8 +655,8 @@ Public Class Form1
                 For j = 0 To mDeviceCount - 1
                     DataLine.Append(vbTab & mSamples(i).ScaledValue(j).ToString)
                 Next j
-                ' "hh" is a 12-hour clock with no AM/PM marker, followed by five fraction digits.
-                DataLine.Append(vbTab & mSamples(i).Timestamp.ToString("MM/dd/yyyy hh:mm:ss.fffff"))
+                ' "HH" is a 24-hour clock, followed by five fraction digits.
+                DataLine.Append(vbTab & mSamples(i).Timestamp.ToString("MM/dd/yyyy HH:mm:ss.fffff"))
                 ' TimeSpan text looks like 00:00:00.0500000 for 50 ms.
                 DataLine.Append(vbTab & TimeDiff.ToString)
                 logFile.WriteLine(DataLine.ToString)
@@ -671,6 +674,8 @@ Public Class Form1
             btnSaveCollectedSamplesToFile.Enabled = False
         Catch ex As Exception
             Log("Caught exception saving collected data to file: " & ex.Message)
+        Finally
+            If logFile IsNot Nothing Then logFile.Close()
         End Try
 
         btnStopLogging.Enabled = False

@@ -26,17 +26,19 @@ Public Class A2StandInTests
     End Sub
 
     <Fact>
-    Sub A2ReadMultiple_ScanListsTheA2sScalesTheirCountAndLogsSamplesToATabSeparatedFile()
+    Sub A2ReadMultiple_ScanListsTheA2sScalesTheirCountLogsSamplesToATabSeparatedFileAndSavesTheirSettings()
         ' The runner's startup folder holds no GALRAVEL.dll, so the A2 prototype is handed to the form before its
         ' constructor runs and to the device manager as its device type. The port scanned is the one saved in the settings.
-        Dim t As Type = GetType(A2ReadMultipleVB2010.Form1), file As String = Path.GetTempFileName()
+        Dim t As Type = GetType(A2ReadMultipleVB2010.Form1), file As String = Path.GetTempFileName(), ini As String = Path.GetTempFileName()
         Using device As New StandIn("sei", "--a2=3,7 --step=0"), f As A2ReadMultipleVB2010.Form1 = Runtime.Serialization.FormatterServices.GetUninitializedObject(t)
             f.A2DeviceType = New A2
             t.GetConstructor(Type.EmptyTypes).Invoke(f, Nothing)
-            f.DeviceSettings = New A2ReadMultipleVB2010.DeviceSettings With {.SelectedPorts = "COM8", .PollInterval = 50}
+            f.DeviceSettings = New A2ReadMultipleVB2010.DeviceSettings With {.FileName = ini, .SelectedPorts = "COM8", .PollInterval = 50}
+            f.DeviceSettings.Add(New A2ReadMultipleVB2010.DeviceInfo With {.Key = "COM9.1", .Description = "Kept"})   ' an A2 not connected now
             Member(f.DeviceManager, "mDeviceTypes").Add(f.A2DeviceType)
             f.Show()
             device.EnterFolder()
+            device.Send("count 7 4294967295")   ' turned backward past zero
             Try
                 Member(f, "lvPorts").Items.Add("COM8").Checked = True
                 Run(f, "btnScan_Click", f, EventArgs.Empty)
@@ -62,14 +64,19 @@ Public Class A2StandInTests
                         End Function, "no samples were saved")
                 Dim lines As String() = IO.File.ReadAllLines(file)
                 Assert.Equal("Record" & vbTab & "<Enter Description> Value" & vbTab & "<Enter Description> Value" & vbTab & "TimeStamp" & vbTab & "TimeDifference", lines(0))
-                Assert.Matches("^1\t50\d\t0\t", lines(1))
+                Assert.Matches("^1\t50\d\t4294967295\t", lines(1))
                 Assert.StartsWith("2" & vbTab, lines(2))
                 Assert.NotEqual(lines(1).Split(vbTab)(1), lines(2).Split(vbTab)(1))   ' each change is logged once
             Finally
-                f.DeviceManager.Shutdown()
+                f.Close()   ' shuts the device manager down and saves the settings
                 IO.File.Delete(file)
             End Try
         End Using
+        Dim saved As New A2ReadMultipleVB2010.DeviceSettings With {.FileName = ini}
+        saved.Read()
+        IO.File.Delete(ini)
+        Assert.Equal("Kept", saved.GetDeviceInfo("COM9.1").Description)
+        Assert.Equal(0.5, saved.GetDeviceInfo("COM8.3").ScaleFactor)
     End Sub
 
 End Class
