@@ -112,8 +112,9 @@ Public Class Form1
         ' WriteIOConfiguration. While this counter is nonzero, that call does nothing, so the
         ' configuration just read is not written back.
         If mUpdating = 0 Then
-            mUpdating = mUpdating + 1
+            ' The counter is raised only after the read, so a read that throws leaves it at zero.
             Dim configuration As UShort = CUShort(mQSB.ReadRegister(QSB.Register.REGISTER_IO_CONFIG))
+            mUpdating = mUpdating + 1
             Dim marker As UShort
 
 
@@ -180,9 +181,10 @@ Public Class Form1
             Me.BeginInvoke(New CountDelegate(AddressOf UpdateCount), args)
 
         ElseIf args.Register = QSB.Register.REGISTER_IO Then
-            ' Polled I/O reads are ignored; only streamed values update the LEDs.
+            ' Polled I/O reads are ignored; only streamed values update the LEDs. Only the low 8
+            ' bits are passed on, as in btnOpenPort_Click.
             If args.Source = RegisterChangeSource.Streaming Then
-                Me.BeginInvoke(New IODelegate(AddressOf UpdateIO), args.Value)
+                Me.BeginInvoke(New IODelegate(AddressOf UpdateIO), &HFFUI And args.Value)
             End If
         End If
     End Sub

@@ -53,6 +53,9 @@ Public Class QSBStandInTests
                 Dim grey As Object = Member(f, "picLEDGrey").Image, green As Object = Member(f, "picLEDGreen").Image
                 WaitFor(Function() Member(f, "picInputBit2Indicator").Image Is grey, "input LED did not follow")
                 Assert.Same(green, Member(f, "picInputBit0Indicator").Image)
+                ' A streamed I/O value above 255 shows its low eight bits, as the open path takes them.
+                Run(f, "mQSB_OnRegisterChange", Nothing, New RegisterChangeEventArgs(QSB.Register.REGISTER_IO, &H109UI, 0, RegisterChangeSource.Streaming, True, False, 0, 0))
+                WaitFor(Function() Member(f, "picInputBit3Indicator").Image Is grey, "a streamed input above 255 did not show")
                 ' Direction bit 0 to output (its toggle unchecked) writes only pin 0 as output.
                 Member(f, "toggleDirectionBit0").Checked = False
                 Assert.Equal(&H100UI, device.Register(2))
