@@ -28,7 +28,7 @@ Public Class Form1
                 btnConnectDisconnect_Click(btnConnectDisconnect, Nothing)
             End If
         Catch ex As Exception
-            MessageBox.Show(Me, "Failed to open connection with A2 device.\n" & ex.Message, "Open Connection with A2 Device", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(Me, "Failed to open connection with A2 device." & vbNewLine & ex.Message, "Open Connection with A2 Device", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -104,7 +104,7 @@ Public Class Form1
                             MessageBox.Show("Successfully initialized the QSB device.", "QSB Initialized",
                                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Else
-                            MessageBox.Show("Failed to initialize the QSB device.\nContact Device Support support@device-vendor.example",
+                            MessageBox.Show("Failed to initialize the QSB device." & vbNewLine & "Contact Device Support support@device-vendor.example",
                                             "QSB Initialized", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         End If
                     End If
@@ -141,7 +141,9 @@ Public Class Form1
     End Sub
 
     Private Sub cbPorts_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbPorts.SelectedIndexChanged
-        If CommPort.IsOpen Then CommPort.Close()
+        ' Closing goes through the Close button's handler, which detaches the data handler and
+        ' updates the buttons.
+        If CommPort.IsOpen Then btnClosePort_Click(sender, e)
         CommPort.PortName = cbPorts.Text
         btnOpenPort.Enabled = True
     End Sub
@@ -182,7 +184,8 @@ Public Class Form1
                 SerialNo = 0
                 Exit While
             Else
-                SerialNo = Long.Parse(InputStr)
+                ' Text that is not a number gives 0, so the prompt comes again.
+                Long.TryParse(InputStr, SerialNo)
             End If
         End While
 

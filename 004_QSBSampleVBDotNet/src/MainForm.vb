@@ -83,6 +83,9 @@ Public Class MainForm
     Private Sub buttonStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonStart.Click
 
         'set up the QSB to start streaming count data to us and start the stream
+        ' SetupGui clicks Start again after each connection change, so the handler attached
+        ' before is taken off first and only one stays attached.
+        RemoveHandler mQsb.OnRegisterValueChanged, AddressOf Me.mQsb_RegisterValueChanged
         AddHandler mQsb.OnRegisterValueChanged, AddressOf Me.mQsb_RegisterValueChanged
         ' The handler is attached before streaming starts so the first streamed values are not
         ' lost.
