@@ -279,9 +279,9 @@ Public Class Form1
     ''' </summary>
     Private Sub LogData(ByVal timeStamp As DateTime)
         If mLoggingData Then
-            ' The sample that reaches mSamplesToCollect ends logging through the Else branch, which
-            ' restores the buttons and runs auto-save. For example, with 1000 to collect, samples 0
-            ' to 999 are filled, and the 1000th event finishes.
+            ' The sample that reaches mSamplesToCollect ends logging at once: LogData runs again and
+            ' takes the Else branch, which restores the buttons and runs auto-save. For example,
+            ' with 1000 to collect, samples 0 to 999 are filled, and the 1000th event finishes.
             If mSamplesCollected < mSamplesToCollect And Not mDataLoggingCancelled Then
                 If mSamplesCollected = 0 Then
                     mDataStartTime = DateTime.Now
