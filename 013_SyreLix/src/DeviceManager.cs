@@ -292,11 +292,11 @@ namespace SyreLix
 						var e = mHardwareEventQueue.Dequeue();
 						// TargetInstance is the Win32_USBControllerDevice association; its
 						// Dependent path carries the VID and PID text that is matched below.
-						ManagementBaseObject bo = (ManagementBaseObject)e.NewEvent.Properties["TargetInstance"].Value;
-						if (bo != null)
+						ManagementBaseObject targetInstance = (ManagementBaseObject)e.NewEvent.Properties["TargetInstance"].Value;
+						if (targetInstance != null)
 						{
 							string connectionEvent = GetConnectionEvent(e.NewEvent.ClassPath.ToString());
-							string dependentVal = bo.Properties["Dependent"].Value.ToString();	//Dependent property is where we can get the VID_PID
+							string dependentVal = targetInstance.Properties["Dependent"].Value.ToString();	//Dependent property is where we can get the VID_PID
 
 							PostStatusUpdate("Received hardware event " + dependentVal + ", " + connectionEvent, Priority.System);
 
@@ -316,18 +316,18 @@ namespace SyreLix
 									// replaced, because the queries are lazy and compare against
 									// the snapshot.
 									var currentPorts = SerialPort.GetPortNames().OrderBy(name => name);
-									var rPorts  = currentPorts.Except(mPorts);
-									var aPorts  = mPorts.Except(currentPorts);
+									var addedPorts  = currentPorts.Except(mPorts);
+									var removedPorts  = mPorts.Except(currentPorts);
 
 									// mPorts holds the snapshot taken by GetPortNames or Initialize.
 									mPorts = currentPorts;
 
-									foreach (var port in aPorts)
+									foreach (var port in removedPorts)
 									{
 									    PostSerialDeviceRemoved(port);
 									}
 
-									foreach (var port in rPorts)
+									foreach (var port in addedPorts)
 									{
 									    PostSerialDeviceAdded(port);
 									}
@@ -338,7 +338,7 @@ namespace SyreLix
 						// Both the event object and the target instance are disposed for every
 						// dequeued event, whether it matched a device or not.
 						e.NewEvent.Dispose();
-						bo?.Dispose();
+						targetInstance?.Dispose();
 					}
 
 					// Clearing the task reference under the lock lets the next arriving event start a
@@ -458,7 +458,7 @@ namespace SyreLix
 					// The loop runs from the end toward the start, and the count is re-checked on
 					// each pass, because closing a device can raise events that shrink the list
 					// while it is being walked.
-					for (int i = 1, d = Devices.Count - 1; d >= 0; d--)
+					for (int devicesLeft = 1, d = Devices.Count - 1; d >= 0; d--)
 					{
 						if (Devices.Count > d)
 						{
@@ -472,8 +472,8 @@ namespace SyreLix
 
 								// The count sent with the event excludes the devices removed so far.
 								// Example: if three devices share COM4, the events report 2, 1, 0.
-								i = mDevices.Where(other => other.Connection == device.Connection && !devicesToRemove.Contains(other)).Count();
-								OnConnectionChanged(new DeviceConnectionEventArgs(device, connection, false, i));
+								devicesLeft = mDevices.Where(other => other.Connection == device.Connection && !devicesToRemove.Contains(other)).Count();
+								OnConnectionChanged(new DeviceConnectionEventArgs(device, connection, false, devicesLeft));
 							}
 						}
 					}
@@ -746,29 +746,29 @@ namespace SyreLix
 		{
 			try
 			{
-				ModifyRegistry reg = new ModifyRegistry();
-				ModifyRegistry reg1 = new ModifyRegistry();
+				ModifyRegistry ftdiBusKey = new ModifyRegistry();
+				ModifyRegistry deviceParametersKey = new ModifyRegistry();
 				// Each FTDI device's registry key is checked to find the one whose PortName
 				// matches this port. Only that one has its latency changed.
-				reg.SubKey = @"SYSTEM\CurrentControlSet\Enum\FTDIBUS";
+				ftdiBusKey.SubKey = @"SYSTEM\CurrentControlSet\Enum\FTDIBUS";
 
-				var allDevices = reg.SubKeyNames();
+				var allDevices = ftdiBusKey.SubKeyNames();
 				if (allDevices != null)
 				{
 					foreach (var dev in allDevices)
 					{
-						reg1.SubKey = reg.SubKey + @"\" + dev + @"\0000\Device Parameters";
-						string portName = reg1.Read("PortName");
+						deviceParametersKey.SubKey = ftdiBusKey.SubKey + @"\" + dev + @"\0000\Device Parameters";
+						string portName = deviceParametersKey.Read("PortName");
 
 						if (portName == comPort)
                         {
-							string current = reg1.Read("LatencyTimer");
+							string current = deviceParametersKey.Read("LatencyTimer");
 							if (current != "1")
                             {
-								reg1.Write("LatencyTimer", 1);
+								deviceParametersKey.Write("LatencyTimer", 1);
 								// The value is read back after writing, because a write without
 								// administrator rights can fail without raising an error.
-								current = reg1.Read("LatencyTimer");
+								current = deviceParametersKey.Read("LatencyTimer");
 								if (current != "1")
 								{
 									PostStatusUpdate("Failed to set LatencyTimer value for " + comPort + " to 1. Must run as Administrator to change this setting.", Priority.System);
@@ -829,27 +829,27 @@ namespace SyreLix
 
 					try
 					{
-						ScanSettings tempSettings = null;
+						ScanSettings scanSettings = null;
 						if (deviceList != null)
 						{
 							// If a device list is given, it must hold at least one entry,
 							// otherwise indexing it throws. Scan settings are taken from the entry
 							// whose ToString matches the device type; when none matches,
-							// tempSettings stays null.
+							// scanSettings stays null.
 							var firstDeviceName = deviceList[0].ToString();
 							var deviceTypeName = devType.ToString();
-							tempSettings = deviceList.FirstOrDefault(x => x.ToString() == devType.ToString())?.ScanSettings;
+							scanSettings = deviceList.FirstOrDefault(x => x.ToString() == devType.ToString())?.ScanSettings;
 						}
 						else
 						{
-							tempSettings = dev.ScanSettings;
+							scanSettings = dev.ScanSettings;
 						}
 						PostStatusUpdate("Scanning device type " + devType.Product + " on " + connection, Priority.System);
-						tempSettings.CancellationToken = ct;
+						scanSettings.CancellationToken = ct;
                         // The error handler is attached only for the duration of this probe, so a
                         // prototype never keeps duplicate handlers from earlier scans.
                         devType.OnError += DevType_OnError;
-                        newDevice = devType.USDInternalCreateInstance(connection, tempSettings);
+                        newDevice = devType.USDInternalCreateInstance(connection, scanSettings);
                         devType.OnError -= DevType_OnError;
                         if (ct.IsCancellationRequested == true)
 						{
