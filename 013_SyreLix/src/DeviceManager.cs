@@ -576,11 +576,6 @@ namespace SyreLix
 				}
 				catch (Exception ex)
 				{
-					if (ex is ReflectionTypeLoadException)
-					{
-						var typeLoadException = ex as ReflectionTypeLoadException;
-						var loaderExceptions = typeLoadException?.LoaderExceptions;
-					}
 					PostStatusUpdate("Caught exception loading supported device types from " + devLibrary + ": " + ex.Message, Priority.System);
 				}
 			}
@@ -594,8 +589,7 @@ namespace SyreLix
 			get
 			{
 
-				var ro = mDevices.AsReadOnly();
-				return ro;
+				return mDevices.AsReadOnly();
 			}
 		}
 
@@ -642,10 +636,9 @@ namespace SyreLix
 			CancellationToken ct = mCancellationTokenSource.Token;
 
 			//Performs a plug and play scan. This is done asynchronously when isAsync is set.
-			Task scanTask;
             if (isAsync)
             {
-                scanTask = Task.Factory.StartNew(() => {
+                Task.Factory.StartNew(() => {
                     this.PerformScan(portsToScan, deviceTypeFilterStrings, deviceList, ct);
                 });
             } else
@@ -654,8 +647,7 @@ namespace SyreLix
             }
 			// When the scan runs in the background, this count is taken before the scan finishes
 			// and is usually 0. The final result arrives through OnScanComplete.
-			int deviceCount = mDevices.Count;
-			return deviceCount;
+			return mDevices.Count;
 		}
 
 		private void PerformScan(string[] portsToScan, string[] deviceTypeFilterStrings, List<IDevice> deviceList, CancellationToken ct)
@@ -825,8 +817,6 @@ namespace SyreLix
 				// when the filter names the type's Product or its class name.
 				if ((deviceTypeFilterStrings == null || deviceTypeFilterStrings.Contains(ALL) == true) || (deviceTypeFilterStrings.Contains(devType.Product)) || (deviceTypeFilterStrings.Contains(devType.GetType().Name)))
 				{
-					var dev = devType;
-
 					try
 					{
 						ScanSettings scanSettings = null;
@@ -837,12 +827,11 @@ namespace SyreLix
 							// whose ToString matches the device type; when none matches,
 							// scanSettings stays null.
 							var firstDeviceName = deviceList[0].ToString();
-							var deviceTypeName = devType.ToString();
 							scanSettings = deviceList.FirstOrDefault(x => x.ToString() == devType.ToString())?.ScanSettings;
 						}
 						else
 						{
-							scanSettings = dev.ScanSettings;
+							scanSettings = devType.ScanSettings;
 						}
 						PostStatusUpdate("Scanning device type " + devType.Product + " on " + connection, Priority.System);
 						scanSettings.CancellationToken = ct;
@@ -874,11 +863,11 @@ namespace SyreLix
 						}
 						PostStatusUpdate("Exception connecting to device on " + connection + ":\n"
 										  + ex.Message, Priority.System);
-						if (dev != null)
+						if (devType != null)
 						{
-							if (dev.IsOpen)
+							if (devType.IsOpen)
 							{
-								dev.Close();
+								devType.Close();
 							}
 						}
 					}
@@ -904,8 +893,7 @@ namespace SyreLix
 		public IDevice GetDeviceOfType(int instanceIndex, Type deviceType)
 		{
 			IDevice returnDevice = null;
-			var devices = Devices;
-			foreach (var device in devices)
+			foreach (var device in Devices)
 			{
 				// instanceIndex is zero-based and counts only matching devices. Index 1 returns
 				// the second device of that type or a subtype.
