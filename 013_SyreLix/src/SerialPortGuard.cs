@@ -239,7 +239,7 @@ namespace SyreLix
         // non string version that allows the use of 0x00 (0) in input and output streams
         public bool SendReceive(byte[] outputBuffer, int bytesToSend, ref byte[] inputBuffer, ref int bytesExpected, int timeoutMS)
         {
-            bool Success = false;
+            bool success = false;
 
             try
             {
@@ -249,10 +249,10 @@ namespace SyreLix
                 {
                     lock (m_thisLock)
                     {
-                        Success = true;
+                        success = true;
 
                         byte[] readBytes = new byte[bytesExpected];
-                        byte[] singleByte = new byte[bytesExpected];
+                        byte[] chunk = new byte[bytesExpected];
 
                         bytesRemaining = bytesExpected;
                         bufferLocation = 0;
@@ -270,7 +270,7 @@ namespace SyreLix
                         // never extended.
                         DateTime endWaitTime = DateTime.Now + TimeSpan.FromMilliseconds(timeoutMS);
 
-                        bool isTimedOut = true;
+                        bool keepReading = true;
 
                         do
                         {
@@ -281,35 +281,35 @@ namespace SyreLix
                             {
                                 // A read that throws, such as on timeout, marks the exchange
                                 // failed and ends the loop after the bytes counted so far.
-                                numberBytesRead = this.BaseStream.Read(singleByte, 0, bytesRemaining);
+                                numberBytesRead = this.BaseStream.Read(chunk, 0, bytesRemaining);
                             
                             }
                             catch (Exception)
                             {
-                                isTimedOut = false;
-                                Success = false;
+                                keepReading = false;
+                                success = false;
                             }
 
                             bytesRemaining -= numberBytesRead;
 
                             for (int i = 0; i < numberBytesRead; i++)
                             {
-                                readBytes[bufferLocation++] = singleByte[i];
+                                readBytes[bufferLocation++] = chunk[i];
 
                             }
 
-                            // Once false, isTimedOut stays false, so the loop exits after this
+                            // Once false, keepReading stays false, so the loop exits after this
                             // pass.
-                            isTimedOut = isTimedOut && (endWaitTime > DateTime.Now);
+                            keepReading = keepReading && (endWaitTime > DateTime.Now);
 
-                        } while ((bytesRemaining > 0) & isTimedOut);
+                        } while ((bytesRemaining > 0) & keepReading);
 
                         // The whole readBytes array is copied, so inputBuffer must hold at least
                         // bytesExpected bytes. Unfilled positions are zero.
                         readBytes.CopyTo(inputBuffer, 0);
 
                         if (bufferLocation != bytesExpected)
-                            Success = false;
+                            success = false;
 
                         // On return, bytesExpected holds how many bytes actually arrived, even
                         // when the call failed.
@@ -323,10 +323,10 @@ namespace SyreLix
             catch (Exception ex)
             {
                 Debug.Print("Caught exception in SendReceive: " + ex.Message);
-                Success = false;
+                success = false;
             }
 
-            return Success;
+            return success;
         }
 
         public string SendReceive(string text, string terminator, int expectedLength, int timeoutMilliseconds)
@@ -366,12 +366,11 @@ namespace SyreLix
                         // Wait for response up to timeoutMilliseconds
 
                         int bytesToRead = this.BytesToRead;
-                        int bytesReceived = bytesToRead;
 
                         DateTime endWaitTime = DateTime.Now + TimeSpan.FromMilliseconds(timeoutMilliseconds);
 
-                        bool isTimedOut = true;
-                        bool isTerminated = false;
+                        bool keepReading = true;
+                        bool mismatch = false;
                         bool stillWaiting = (expectedLength > 0);
                         bool timeoutValid = true;
 
@@ -379,7 +378,7 @@ namespace SyreLix
 
                         char[] terminatorArray = terminator.ToCharArray();
 
-                        while (isTimedOut & stillWaiting & timeoutValid )
+                        while (keepReading & stillWaiting & timeoutValid )
                         {
 
                             if (bytesToRead > 0)
@@ -398,7 +397,7 @@ namespace SyreLix
                                     // compared with the terminator after each one. Nothing past
                                     // the terminator is consumed, and at most expectedLength
                                     // characters are read.
-                                    while ((bytesToRead > 0) & isTimedOut && (bufferLocation < expectedLength) )
+                                    while ((bytesToRead > 0) & keepReading && (bufferLocation < expectedLength) )
                                     {
 
                                         this.Read(buffer, bufferLocation, 1);
@@ -411,33 +410,33 @@ namespace SyreLix
                                         if (bufferLocation >= terminator.Length)
                                         {
 
-                                            isTimedOut = true;
-                                            isTerminated = false;
+                                            keepReading = true;
+                                            mismatch = false;
                                             i = 0;
 
                                             while (i < terminator.Length)
                                             {
 
-                                                // Despite its name, isTerminated is set when a
-                                                // character differs. Clearing isTimedOut when every
-                                                // character matched is what ends both loops.
+                                                // mismatch is set when a character differs.
+                                                // Clearing keepReading when every character
+                                                // matched is what ends both loops.
                                                 if (buffer[bufferLocation - terminator.Length + i] != terminatorArray[i])
                                                 {
-                                                    isTerminated = true;
+                                                    mismatch = true;
                                                     break;
                                                 }
 
                                                 i++;
                                             }
-                                            if (!isTerminated)
-                                                isTimedOut = false;
+                                            if (!mismatch)
+                                                keepReading = false;
 
                                         }
 
                                         bytesToRead = this.BytesToRead;
                                     }
 
-                                    stillWaiting = (bufferLocation < expectedLength) & isTimedOut;
+                                    stillWaiting = (bufferLocation < expectedLength) & keepReading;
 
                                 }
                                 else
@@ -449,11 +448,11 @@ namespace SyreLix
                                         // available, so the buffer never exceeds expectedLength.
                                         // Example: expected 10, already 4, 8 waiting gives a read
                                         // of 6.
-                                        int referencedBytesToRead = (((expectedLength - bufferLocation) >= bytesToRead ? bytesToRead : expectedLength - bufferLocation));
+                                        int readCount = (((expectedLength - bufferLocation) >= bytesToRead ? bytesToRead : expectedLength - bufferLocation));
 
-                                        this.Read(buffer, bufferLocation, referencedBytesToRead);
+                                        this.Read(buffer, bufferLocation, readCount);
 
-                                        bufferLocation += referencedBytesToRead;
+                                        bufferLocation += readCount;
 
                                         stillWaiting = (bufferLocation < expectedLength);
 
