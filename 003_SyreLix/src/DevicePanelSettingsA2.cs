@@ -37,8 +37,8 @@ namespace SyreLix
         {
             // A null result means nothing usable was stored; the caller then gets a fresh object
             // holding the field initializers as defaults.
-            DevicePanelSettingsA2 modules = (DevicePanelSettingsA2)XmlRead(typeof(DevicePanelSettingsA2), "SEI Bus", a2.ToString());
-            return (modules != null ? modules : new DevicePanelSettingsA2());
+            DevicePanelSettingsA2 settings = (DevicePanelSettingsA2)XmlRead(typeof(DevicePanelSettingsA2), "SEI Bus", a2.ToString());
+            return (settings != null ? settings : new DevicePanelSettingsA2());
         }
 
         /// <summary>

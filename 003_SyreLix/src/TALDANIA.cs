@@ -80,11 +80,11 @@ namespace SyreLix
                 // This is the default
                 mItems.Add(comPort, new SEIBus(comPort, 9600));
             }
-            SEIBus mda = null;
+            SEIBus bus = null;
             // The key was just ensured present, so the lookup always finds a bus and the method
             // never returns null.
-            mItems.TryGetValue(comPort, out mda);
-            return mda;            
+            mItems.TryGetValue(comPort, out bus);
+            return bus;            
         }
     }
 

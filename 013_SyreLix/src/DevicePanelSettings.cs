@@ -54,7 +54,7 @@ namespace SyreLix
         /// </summary>
         public static DevicePanelSettings XmlRead(Type classTypeOf, string deviceType, string fileNameWithoutExt)
         {
-            DevicePanelSettings dps = null;
+            DevicePanelSettings settings = null;
             try
             {
                 string filename = GetDevicePanelSettingsPath(deviceType) + fileNameWithoutExt + XML_EXTENSION;
@@ -67,7 +67,7 @@ namespace SyreLix
                     XmlSerializer xmlSerializer = new XmlSerializer(mapping);
                     using (TextReader reader = new StreamReader(filename))
                     {
-                        dps = (DevicePanelSettings)(xmlSerializer.Deserialize(reader));
+                        settings = (DevicePanelSettings)(xmlSerializer.Deserialize(reader));
                     }
                 }
             }
@@ -80,7 +80,7 @@ namespace SyreLix
                 Debug.Print("Error in XmlRead(): " + ex.Message);
            }
 
-            return dps;
+            return settings;
         }
 
         /// <summary>

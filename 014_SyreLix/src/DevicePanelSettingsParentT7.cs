@@ -13,12 +13,12 @@ namespace SyreLix
         #region Constructors ---------------------------------------------
         public static DevicePanelSettingsParentT7 XmlRead( T7 t7 )
         {
-            DevicePanelSettingsParentT7 mDevicePanelSettings = (DevicePanelSettingsParentT7)XmlRead( typeof( DevicePanelSettingsParentT7 ), "T7", t7.ToString() );
+            DevicePanelSettingsParentT7 settings = (DevicePanelSettingsParentT7)XmlRead( typeof( DevicePanelSettingsParentT7 ), "T7", t7.ToString() );
             // A null result falls back to defaults, so callers never receive null.
-            if (mDevicePanelSettings == null) {
-                mDevicePanelSettings = new DevicePanelSettingsParentT7();
+            if (settings == null) {
+                settings = new DevicePanelSettingsParentT7();
             }
-            return mDevicePanelSettings;
+            return settings;
         }
         public bool XmlWrite( T7 t7 )
         {

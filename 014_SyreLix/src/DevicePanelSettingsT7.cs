@@ -15,13 +15,13 @@ namespace SyreLix
         {
             // Reading or writing is keyed by "T7" plus the device's ToString(), so each device
             // keeps its own settings.
-            DevicePanelSettingsT7 mDevicePanelSettings = (DevicePanelSettingsT7)XmlRead( typeof( DevicePanelSettingsT7 ), "T7", t7.ToString() );
+            DevicePanelSettingsT7 settings = (DevicePanelSettingsT7)XmlRead( typeof( DevicePanelSettingsT7 ), "T7", t7.ToString() );
             // Null falls back to a fresh instance with the field defaults below, so callers never
             // receive null.
-            if (mDevicePanelSettings == null) {
-                mDevicePanelSettings = new DevicePanelSettingsT7();
+            if (settings == null) {
+                settings = new DevicePanelSettingsT7();
             }
-            return mDevicePanelSettings;
+            return settings;
         }
         public bool XmlWrite( T7 t7 )
         {
