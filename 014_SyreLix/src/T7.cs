@@ -158,14 +158,14 @@ namespace SyreLix
 
         private bool ReadInfo()
         {
-            byte[] r = Transfer(CMD_INFO, INFO_LENGTH);
-            if (r?.Length != INFO_LENGTH)
+            byte[] reply = Transfer(CMD_INFO, INFO_LENGTH);
+            if (reply?.Length != INFO_LENGTH)
                 return false;
-            mSerialNumber = (r[2] << 24) | (r[3] << 16) | (r[4] << 8) | r[5];
+            mSerialNumber = (reply[2] << 24) | (reply[3] << 16) | (reply[4] << 8) | reply[5];
             // A short holds at most 32767 bits per second.
-            mConnectionSpeed = (short)Math.Min((r[6] << 24) | (r[7] << 16) | (r[8] << 8) | r[9], short.MaxValue);
-            mProductType = Encoding.ASCII.GetString(r, 10, 8).TrimEnd('\0');
-            mFirmwareVersion = Encoding.ASCII.GetString(r, 18, 8).TrimEnd('\0');
+            mConnectionSpeed = (short)Math.Min((reply[6] << 24) | (reply[7] << 16) | (reply[8] << 8) | reply[9], short.MaxValue);
+            mProductType = Encoding.ASCII.GetString(reply, 10, 8).TrimEnd('\0');
+            mFirmwareVersion = Encoding.ASCII.GetString(reply, 18, 8).TrimEnd('\0');
             return true;
         }
 
@@ -175,7 +175,7 @@ namespace SyreLix
         /// </summary>
         public bool Ping(bool keepPortOpen, bool scanDefaultBaudRateOnly)
         {
-            ScanSettings s = ScanSettings;
+            ScanSettings settings = ScanSettings;
             int firstBaudRate = BaudRate;
             try
             {
@@ -185,9 +185,9 @@ namespace SyreLix
                 foreach (int rate in scanDefaultBaudRateOnly ? new[] { firstBaudRate } : BAUD_RATES.Where(b => b != firstBaudRate).Prepend(firstBaudRate))
                 {
                     SetPortBaudRate(rate);
-                    for (int a = s.AddressStart; a <= s.AddressEnd && (s.LimitDeviceCount <= 1 || DeviceCount < s.LimitDeviceCount); a++)
+                    for (int address = settings.AddressStart; address <= settings.AddressEnd && (settings.LimitDeviceCount <= 1 || DeviceCount < settings.LimitDeviceCount); address++)
                     {
-                        T7 t7 = new T7(this, (byte)a);
+                        T7 t7 = new T7(this, (byte)address);
                         if (t7.ReadInfo())
                         {
                             mDevices.Add(t7);
@@ -239,10 +239,10 @@ namespace SyreLix
 
         private static byte Checksum(byte[] bytes, int count)
         {
-            byte x = 0;
+            byte sum = 0;
             for (int i = 0; i < count; i++)
-                x ^= bytes[i];
-            return x;
+                sum ^= bytes[i];
+            return sum;
         }
 
         /// <summary>
