@@ -181,8 +181,8 @@ namespace SyreLix
             // and the early return stops the label from being touched from the wrong thread.
             if (InvokeRequired)
             {
-                MethodInvoker d = () => { UpdateDeviceCount(); };
-                this.BeginInvoke(d);
+                MethodInvoker invoker = () => { UpdateDeviceCount(); };
+                this.BeginInvoke(invoker);
                 return; // Must return because the BeginInvoke() will call this function.
             }
             else
@@ -619,26 +619,26 @@ namespace SyreLix
                 // becomes { 0x0A, 0x1F }. Two separators in a row produce an empty token, and
                 // byte.Parse throws on that; a token above FF throws an overflow. Both are caught
                 // and logged below.
-                string[] commandArray = txtOutput.Text.Trim().Split(new char[] { ',', ' ', '.', '-' });
+                string[] tokens = txtOutput.Text.Trim().Split(new char[] { ',', ' ', '.', '-' });
 
-                byte[] inputBuffer = new byte[commandArray.Length];
-                byte[] outputBuffer = new byte[20];
+                byte[] command = new byte[tokens.Length];
+                byte[] reply = new byte[20];
 
-                int j;
-                for (int i = 0; i < commandArray.Length; i++)
+                int replyLength;
+                for (int i = 0; i < tokens.Length; i++)
                 {
                     // AllowHexSpecifier reads each token as hexadecimal without a "0x" prefix, so
                     // "10" is 16.
-                    inputBuffer[i] = byte.Parse(commandArray[i], NumberStyles.AllowHexSpecifier);
+                    command[i] = byte.Parse(tokens[i], NumberStyles.AllowHexSpecifier);
                 }
 
-                // j is passed by reference, so SendReceive may change it. It is set again on every
-                // send.
-                j = 10;
+                // replyLength is passed by reference, so SendReceive may change it. It is set again
+                // on every send.
+                replyLength = 10;
 
                 // The send length is the number of parsed tokens, which always equals
-                // inputBuffer.Length.
-                mT7Parent.SendReceive(inputBuffer, commandArray.Length, ref outputBuffer, ref j, 150);
+                // command.Length.
+                mT7Parent.SendReceive(command, tokens.Length, ref reply, ref replyLength, 150);
             }
             catch (Exception ex)
             {
