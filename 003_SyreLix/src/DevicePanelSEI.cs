@@ -432,18 +432,18 @@ namespace SyreLix
                 // Bytes may be separated by a comma, space, period or hyphen. Each token is read
                 // as hex, so "0A 1F" sends {0x0A, 0x1F}. Empty text, doubled separators or a token
                 // above FF make the parse throw, and nothing is sent.
-                string[] strings = txtOutput.Text.Trim().Split(new char[] { ',', ' ', '.', '-' });
-                byte[] data = new byte[strings.Length];
-                byte[] recv = new byte[20];
-                int length = 10;
+                string[] tokens = txtOutput.Text.Trim().Split(new char[] { ',', ' ', '.', '-' });
+                byte[] data = new byte[tokens.Length];
+                byte[] reply = new byte[20];
+                int replyLength = 10;
 
-                for (int i = 0; i < strings.Length; i++)
+                for (int i = 0; i < tokens.Length; i++)
                 {
-                    data[i] = byte.Parse(strings[i], System.Globalization.NumberStyles.AllowHexSpecifier);
+                    data[i] = byte.Parse(tokens[i], System.Globalization.NumberStyles.AllowHexSpecifier);
                 }
 
-                // Only strings.Length bytes are passed, which always equals data.Length here.
-                mSEIBus.SendReceive(data, strings.Length, ref recv, ref length, 150);
+                // Only tokens.Length bytes are passed, which always equals data.Length here.
+                mSEIBus.SendReceive(data, tokens.Length, ref reply, ref replyLength, 150);
             }
             catch (Exception ex)
             {
