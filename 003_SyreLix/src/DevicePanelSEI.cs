@@ -118,7 +118,7 @@ namespace SyreLix
             this.OnDeviceClosing += new EventHandler(DevicePanelSEI_OnDeviceClosing);
 
             //set the window icon
-            picDeviceIcon.Image = (System.Drawing.Image)Device.GetIcon().ToBitmap();
+            picDeviceIcon.Image = Device.GetIcon().ToBitmap();
 
             //register for bus events
             mSEIBus.OnOpened += new EventHandler(mSEIBus_OnOpened);

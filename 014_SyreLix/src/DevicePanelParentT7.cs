@@ -135,7 +135,7 @@ namespace SyreLix
             // before any event is hooked.
             mT7Parent = (T7) Device;
 
-            picDeviceIcon.Image = (Image)Device.GetIcon().ToBitmap();
+            picDeviceIcon.Image = Device.GetIcon().ToBitmap();
 
             mT7Parent.OnOpened += new EventHandler ( DevicePanelParentT7_OnOpened );
             mT7Parent.OnClosed += new EventHandler ( DevicePanelParentT7_OnClosed );
