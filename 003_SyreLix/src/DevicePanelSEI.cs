@@ -99,7 +99,7 @@ namespace SyreLix
         {
             // Width is fixed at 700. Height follows the flow panel plus twice its bottom margin.
             // For example, Top 34, Height 658 and Margin.Bottom 3 give 34 + 658 + 6 = 698.
-            this.Size = new Size(700, flowLayoutPanel1.Top + flowLayoutPanel1.Height + (flowLayoutPanel1.Margin.Bottom * 2));
+            this.Size = new Size(DEFAULT_WIDTH, flowLayoutPanel1.Top + flowLayoutPanel1.Height + (flowLayoutPanel1.Margin.Bottom * 2));
         }
 
         private void chkDisplayActivityLog_CheckedChanged(object sender, EventArgs e)

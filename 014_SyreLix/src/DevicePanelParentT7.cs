@@ -94,7 +94,7 @@ namespace SyreLix
             // Width is fixed at 700, and height follows the flow panel plus twice its bottom
             // margin. With the designer values Top 34, Height 533 and a margin of 3, the height is
             // 34 + 533 + 6 = 573.
-            Size = new Size ( 700, flowLayoutPanel1.Top + flowLayoutPanel1.Height + flowLayoutPanel1.Margin.Bottom * 2 );
+            Size = new Size ( DEFAULT_WIDTH, flowLayoutPanel1.Top + flowLayoutPanel1.Height + flowLayoutPanel1.Margin.Bottom * 2 );
         }
 
         /// <summary>
