@@ -12,7 +12,7 @@ namespace T7HelloWorldConsole
             var controller = new SyreLix.T7()
             {
                 Connection = COM_PORT, // use your actual COM port here
-                Address = 126,
+                Address = SyreLix.T7.BROADCAST_ADDRESS,
             };
             controller.ScanSettings.LimitDeviceCount = 2; // Set to more than 1 to limit number of devices found, cannot use 0 or 1.
             // Subscribe before the scan so errors raised by Ping are reported.
