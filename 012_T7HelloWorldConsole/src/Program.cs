@@ -16,7 +16,7 @@ namespace T7HelloWorldConsole
             };
             controller.ScanSettings.LimitDeviceCount = 2; // Set to more than 1 to limit number of devices found, cannot use 0 or 1.
             // Subscribe before the scan so errors raised by Ping are reported.
-            controller.OnError += MT7_OnError;
+            controller.OnError += Controller_OnError;
             Console.WriteLine("Scanning for T7's on " + controller.Connection + " in Standard mode...");
 
             // Devices are enumerated only when the scan succeeds; otherwise the tool goes straight
@@ -30,25 +30,25 @@ namespace T7HelloWorldConsole
                     // and the comm-setting commands.
                     var t7 = (SyreLix.T7)device;
                     int serialNumber = 0;
-                    string FwStr = String.Empty;
-                    string ProdType = String.Empty;
-                    short ConnectionSpeed = 0;
-                    if (t7.GetDeviceInfo(ref serialNumber, ref FwStr, ref ProdType, ref ConnectionSpeed))
+                    string firmware = String.Empty;
+                    string productType = String.Empty;
+                    short connectionSpeed = 0;
+                    if (t7.GetDeviceInfo(ref serialNumber, ref firmware, ref productType, ref connectionSpeed))
                     {   // type is like 'T7-SSI'
                         // serialNumber is like 4392
-                        // FwStr is like "9.13"
+                        // firmware is like "9.13"
                         // Connection Speed is in bits per second.
-                        Console.WriteLine(string.Format("Address: {0}, Product Type: {1}, Serial Number: {2}, Firmware: {3}", t7.Address, ProdType, serialNumber, FwStr));
+                        Console.WriteLine(string.Format("Address: {0}, Product Type: {1}, Serial Number: {2}, Firmware: {3}", t7.Address, productType, serialNumber, firmware));
 
                         // Commands only needed when specifying Protocol, Baudrate, or Parity.
                         // There is no request command for the current setting, so just send the current value of the setting back to the device.
-                        SyreLix.Protocol mm_protocol = SyreLix.Protocol.RS232;
-                        SyreLix.T7.BaudRateCode mm_bOsc_BaudRateCode = SyreLix.T7.BaudRateCode.Baud9600;
-                        Parity mm_parity_notUsed = Parity.None;
+                        SyreLix.Protocol protocol = SyreLix.Protocol.RS232;
+                        SyreLix.T7.BaudRateCode baudRateCode = SyreLix.T7.BaudRateCode.Baud9600;
+                        Parity parityNotUsed = Parity.None;
 
                         // Each device found gets the same fixed protocol and baud rate, RS232 at
                         // 9600.
-                        t7.InitCommSettingProtocolAndParity(mm_protocol, mm_bOsc_BaudRateCode, mm_parity_notUsed);
+                        t7.InitCommSettingProtocolAndParity(protocol, baudRateCode, parityNotUsed);
                     }
                 }
             }
@@ -65,11 +65,11 @@ namespace T7HelloWorldConsole
 
             // Unhook the error handler before closing so messages raised during Close are not
             // written after the run has ended.
-            controller.OnError -= MT7_OnError;
+            controller.OnError -= Controller_OnError;
             controller.Close();
         }
 
-        private static void MT7_OnError(SyreLix.ErrorMessageEventArgs args)
+        private static void Controller_OnError(SyreLix.ErrorMessageEventArgs args)
         {
             Console.WriteLine("T7 Message: " + args.Message);
         }
