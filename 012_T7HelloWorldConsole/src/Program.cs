@@ -61,7 +61,7 @@ namespace T7HelloWorldConsole
                 Thread.Sleep(10);
             }
 
-            var key = Console.ReadKey(true);
+            Console.ReadKey(true);
 
             // Unhook the error handler before closing so messages raised during Close are not
             // written after the run has ended.
