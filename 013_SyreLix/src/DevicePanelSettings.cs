@@ -91,8 +91,7 @@ namespace SyreLix
         public bool XmlWrite(string deviceType, string fileNameWithoutExt)
         {
             bool result = false;
-            string temp = fileNameWithoutExt;
-            if (temp.Length == 0)
+            if (fileNameWithoutExt.Length == 0)
             {
                 MessageBox.Show("The filename cannot be empty!");
             }
