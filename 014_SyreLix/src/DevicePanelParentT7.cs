@@ -469,11 +469,9 @@ namespace SyreLix
                                 // one row under the first device's serial number.
                                 if (item != null && item.SubItems[COL_DESCRIPTION_INDEX].Text == args.Data)
                                 {
-                                    # region LocalizationFix
                                     // A repeat moves the row's time to the latest occurrence, so
                                     // the Time column shows the last occurrence, not the first.
                                     item.Text = args.TimeStamp.ToShortDateString() + " " + args.TimeStamp.ToLongTimeString();
-                                    #endregion
 
                                     // The Repeat column counts extra occurrences, not the total. A
                                     // new row starts at "0", so three identical messages in a row
@@ -486,9 +484,7 @@ namespace SyreLix
 
                             if (!repeat)
                             {
-                            # region LocalizationFix
                                 item = lvActivity.Items.Add(args.TimeStamp.ToShortDateString() + " " + args.TimeStamp.ToLongTimeString());
-                                #endregion
 
                                 item.SubItems.Add(args.Device.SerialNumber.ToString());
                                 item.SubItems.Add(args.Data);
