@@ -304,7 +304,7 @@ namespace SyreLix
 
                         if (e != null)
                         {
-                            bool bFoundit = false;
+                            bool repeat = false;
                             if (lvActivity.Items.Count > 0)
                             {
                                 listItem = lvActivity.Items[lvActivity.Items.Count - 1];
@@ -314,11 +314,11 @@ namespace SyreLix
                                     listItem.Text = e.TimeStamp.ToShortDateString() + " " + e.TimeStamp.ToLongTimeString();
                                     //update the repeat count
                                     listItem.SubItems[COL_REPEAT_INDEX].Text = (int.Parse(listItem.SubItems[COL_REPEAT_INDEX].Text) + 1).ToString();
-                                    bFoundit = true;
+                                    repeat = true;
                                 }
                             }
 
-                            if (!bFoundit)
+                            if (!repeat)
                             {
                                 listItem = lvActivity.Items.Add(e.TimeStamp.ToShortDateString() + " " + e.TimeStamp.ToLongTimeString());
                                 listItem.SubItems.Add(e.Device.SerialNumber.ToString());

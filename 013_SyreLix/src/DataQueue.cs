@@ -56,7 +56,7 @@ namespace SyreLix
             }
         }
 
-        public void Add(T c)
+        public void Add(T item)
         {
             lock(mQueueLock)
             {                
@@ -64,7 +64,7 @@ namespace SyreLix
                     throw new Exception("DataQueue Overflow.");
 
                 mSize++;    // increment the size              
-                mQueue[mHead++] = c;    // add the byte
+                mQueue[mHead++] = item;    // add the byte
 
                 // reset the head if necessary
                 if (mHead >= mMaxSize)
@@ -82,8 +82,8 @@ namespace SyreLix
 
             // add the new bytes. No need to lock here because we know the array has
             // room for the new data and the Add(T) function already handles locking
-            foreach (T c in data)
-                Add(c);
+            foreach (T item in data)
+                Add(item);
         }
 
         public T Get()   // get the next character in the Queue

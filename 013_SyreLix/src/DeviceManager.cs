@@ -495,14 +495,14 @@ namespace SyreLix
 		/// <summary>
 		/// GetConnectionEvent: Get the connection event from the management event string
 		/// </summary>
-		/// <param name="sEvent"></param>
+		/// <param name="eventClassPath"></param>
 		/// <returns></returns>
-		private string GetConnectionEvent(string sEvent)
+		private string GetConnectionEvent(string eventClassPath)
 		{
-			string connection = "disconnected";
-			if (sEvent.Contains("__InstanceCreationEvent"))
-				connection = "connected";
-			return connection;
+			string connectionEvent = "disconnected";
+			if (eventClassPath.Contains("__InstanceCreationEvent"))
+				connectionEvent = "connected";
+			return connectionEvent;
 		}
 
 		/// <summary>
