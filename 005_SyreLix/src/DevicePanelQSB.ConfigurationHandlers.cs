@@ -75,12 +75,12 @@ namespace SyreLix
 						}
 						UpdateCount();
 					}
-					catch (System.Exception ex2)
+					catch (System.Exception ex)
 					{
 						if (optStreamCounter.Checked)
-							Log("Caught exception in optAngle_CheckedChanged() streaming encoder count: " + ex2);
+							Log("Caught exception in optAngle_CheckedChanged() streaming encoder count: " + ex);
 						else
-							Log("Caught exception in optAngle_CheckedChanged() getting encoder count: " + ex2);
+							Log("Caught exception in optAngle_CheckedChanged() getting encoder count: " + ex);
 					}
 				}
 				finally

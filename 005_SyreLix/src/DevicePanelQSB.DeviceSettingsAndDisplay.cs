@@ -169,14 +169,14 @@ namespace SyreLix
 				{
 					try
 					{
-						uint ctrl_0 = mRegister.ReadRegister((byte)QSB.CommandRegister.CounterMode_1);
-						UpdateCounterModeRegister1Controls(ctrl_0);
+						uint counterModeRegister1 = mRegister.ReadRegister((byte)QSB.CommandRegister.CounterMode_1);
+						UpdateCounterModeRegister1Controls(counterModeRegister1);
 						// Set the encoder mode
 						mEncoderMode = mRegister.ReadRegister((byte)QSB.CommandRegister.MotorSetup);
 						UpdateEncoderMode();
 						// Set counter mode register edit fields
-						uint ctrl_1 = mRegister.ReadRegister((byte)QSB.CommandRegister.CounterMode_0);
-						UpdateCounterModeRegister0Controls(ctrl_1);
+						uint counterModeRegister0 = mRegister.ReadRegister((byte)QSB.CommandRegister.CounterMode_0);
+						UpdateCounterModeRegister0Controls(counterModeRegister0);
 
 						ReadEncoderCountAndStatus();
 
@@ -649,9 +649,9 @@ namespace SyreLix
 					break;
 				case QSB.Register.EncoderStatus:
 					// Only the low byte of the value is kept as the encoder status.
-					byte count = (byte)(args.Value & 0xFF);
-					mEncoderStatusChanged = (mEncoderStatus != count) ? true : false;
-					mEncoderStatus = count;
+					byte status = (byte)(args.Value & 0xFF);
+					mEncoderStatusChanged = (mEncoderStatus != status) ? true : false;
+					mEncoderStatus = status;
 					// we have all the data necessary for logging if the logging background worker is running
 					if (mLoggingBackgroundWorker.IsBusy)
 					{
@@ -695,17 +695,17 @@ namespace SyreLix
 					// Converts the timestamp difference to minutes at 3.255208e-05 (1/30720) minutes
 					// per tick of 1/512 s, so 30720 ticks give 1.0 minute. Math.Abs keeps the
 					// interval positive even when the timestamp wraps.
-					double milliSeconds = Math.Abs(mTimeReadDifference) * 3.255208e-05f;
+					double minutes = Math.Abs(mTimeReadDifference) * 3.255208e-05f;
 
 					// read in the difference in counts
 					double countReadDifference = Math.Abs(mCountReadDifference);
 
 					// A zero preset or a zero interval leaves mSpeed at its previous value, which
 					// avoids dividing by zero.
-					if ((mPresetValue > 0) && (milliSeconds > 0))
+					if ((mPresetValue > 0) && (minutes > 0))
 					{
 						// calculate the counter revolutions per minute
-						mSpeed = (countReadDifference / mPresetValue) / (milliSeconds);
+						mSpeed = (countReadDifference / mPresetValue) / (minutes);
 					}
 					// check for the logging background worker being busy
 					if (mLoggingBackgroundWorker.IsBusy)
@@ -759,7 +759,7 @@ namespace SyreLix
 			// one row, shifted down by one to sit below the header.
 			int totalRows = (mSamplesCollected == 1) ? 2 : 1;
 			int currentRow = 0;
-			object[,] stream_data = new object[totalRows, 6];
+			object[,] streamData = new object[totalRows, 6];
 
 			// The timestamp difference is scaled by 1.953125 to give milliseconds, so a difference
 			// of 512 gives 1000 ms. The first write after a reset of mLastExcelWriteTime reports
@@ -769,23 +769,23 @@ namespace SyreLix
 
 			if (totalRows > 1)
 			{
-				stream_data[currentRow, 0] = "Record";
-				stream_data[currentRow, 1] = mDisplayUnits;
-				stream_data[currentRow, 2] = "Status";
-				stream_data[currentRow, 3] = "Input";
-				stream_data[currentRow, 4] = "DateTimeStamp";
-				stream_data[currentRow, 5] = "TimeDifference(ms)";
+				streamData[currentRow, 0] = "Record";
+				streamData[currentRow, 1] = mDisplayUnits;
+				streamData[currentRow, 2] = "Status";
+				streamData[currentRow, 3] = "Input";
+				streamData[currentRow, 4] = "DateTimeStamp";
+				streamData[currentRow, 5] = "TimeDifference(ms)";
 				currentRow++;
 			}
-			stream_data[currentRow, 0] = (uint)mSamplesCollected;
-			stream_data[currentRow, 1] = displayedValue;
-			stream_data[currentRow, 2] = mEncoderStatus;
-			stream_data[currentRow, 3] = (byte)(mIOValue & 0xFF);
-			stream_data[currentRow, 4] = timeStamp;
-			stream_data[currentRow, 5] = timeDifference;
+			streamData[currentRow, 0] = (uint)mSamplesCollected;
+			streamData[currentRow, 1] = displayedValue;
+			streamData[currentRow, 2] = mEncoderStatus;
+			streamData[currentRow, 3] = (byte)(mIOValue & 0xFF);
+			streamData[currentRow, 4] = timeStamp;
+			streamData[currentRow, 5] = timeDifference;
 			// Sample 1 starts at row 1, where the header goes. Sample n goes to row n+1, leaving
 			// the header in place.
-			StreamDataToExcel((mSamplesCollected == 1) ? mSamplesCollected : mSamplesCollected + 1, 1, stream_data);
+			StreamDataToExcel((mSamplesCollected == 1) ? mSamplesCollected : mSamplesCollected + 1, 1, streamData);
 			mLastExcelWriteTime = timeStamp;
 		}
 
@@ -802,9 +802,9 @@ namespace SyreLix
 			}
 			else
 			{
-				int mCountSigned = ((int)mCountRead);
+				int countSigned = ((int)mCountRead);
 
-				lblSignedCount.Text = mCountSigned.ToString();
+				lblSignedCount.Text = countSigned.ToString();
 
 				int calculatedRevolutions = 0;
 				int calculatedPosition = 0;
@@ -812,8 +812,8 @@ namespace SyreLix
 				if (mCPR > 0)
 				{
 					// Read the revolutions and position by calculating with the CPR
-					calculatedRevolutions = (int)((long)mCountSigned / mCPR);
-					calculatedPosition = (int)((long)mCountSigned % mCPR);
+					calculatedRevolutions = (int)((long)countSigned / mCPR);
+					calculatedPosition = (int)((long)countSigned % mCPR);
 					lblRevolutions.Text = calculatedRevolutions.ToString();
 					lblCalculatedPosition.Text = calculatedPosition.ToString();
 				}
@@ -825,15 +825,15 @@ namespace SyreLix
 
 				if (optSpeed.Checked)
 				{
-					double milliSeconds = Math.Abs(mTimeReadDifference) * 3.255208e-05f;
+					double minutes = Math.Abs(mTimeReadDifference) * 3.255208e-05f;
 
 					// read in the difference in counts
 					double countReadDifference = Math.Abs(mCountReadDifference);
 
-					if ((mPresetValue > 0) && (milliSeconds > 0))
+					if ((mPresetValue > 0) && (minutes > 0))
 					{
 						// calculate the counter revolutions per minute
-						mSpeed = (countReadDifference / mPresetValue) / (milliSeconds);
+						mSpeed = (countReadDifference / mPresetValue) / (minutes);
 
 						aGauge1.Value = (float)mSpeed;
 						aGauge1.CapText = mSpeed.ToString("F1");
@@ -852,7 +852,7 @@ namespace SyreLix
 					aGauge1.Cap_Idx = 3;
 					aGauge1.CapText = calculatedRevolutions.ToString();
 					aGauge1.Cap_Idx = 4;
-					aGauge1.CapText = mCountSigned.ToString();
+					aGauge1.CapText = countSigned.ToString();
 					aGauge1.Cap_Idx = 0;
 					aGauge1.CapText = calculatedPosition.ToString();
 					aGauge1.Value = calculatedPosition;
@@ -1112,11 +1112,11 @@ namespace SyreLix
 				mUpdating++;
 
 				// enble/disable counting
-				byte countingEnable = (byte)((counterModeRegister1 & (uint)QSB.CounterMode.CountingDisabled));
+				byte countingDisabled = (byte)((counterModeRegister1 & (uint)QSB.CounterMode.CountingDisabled));
 				// The counter checkbox shows the inverse of the CountingDisabled bit.
-				if (chkCounterEnabled.Checked != !(countingEnable == (uint)QSB.CounterMode.CountingDisabled))
+				if (chkCounterEnabled.Checked != !(countingDisabled == (uint)QSB.CounterMode.CountingDisabled))
 				{
-					chkCounterEnabled.Checked = !(countingEnable == (uint)QSB.CounterMode.CountingDisabled);
+					chkCounterEnabled.Checked = !(countingDisabled == (uint)QSB.CounterMode.CountingDisabled);
 				}
 
 				// Invert Index Octet
@@ -1189,7 +1189,7 @@ namespace SyreLix
 		}
 		#endregion Description
 		#region Tabs
-		private void tabControl3_SelectedIndexChanged(object sender, EventArgs e)
+		private void tabConfiguration_SelectedIndexChanged(object sender, EventArgs e)
 		{
 			// Cancel data logging and streaming first
 			btnStopLogging_Click(null, null);

@@ -476,7 +476,7 @@ namespace SyreLix
 				if (chkStreamToExcel.Checked)
 				{
 					mExcelApp = new Excel.Application { Visible = true };
-					mExcelWorkBook = mExcelApp.Workbooks.Add(misValue);
+					mExcelWorkBook = mExcelApp.Workbooks.Add(mMissingValue);
 					mExcelWorkSheet = (Excel.Worksheet)mExcelWorkBook.Worksheets[1];
 					mSamplesCollected = 0;
 					mLastExcelWriteTime = 0;
@@ -507,11 +507,11 @@ namespace SyreLix
 					{
 						if (dialog.ShowDialog() == DialogResult.OK)
 						{
-							mExcelWorkBook.SaveAs(dialog.FileName, misValue, misValue, misValue, misValue, misValue, Excel.XlSaveAsAccessMode.xlNoChange, misValue, misValue, misValue, misValue, misValue);
+							mExcelWorkBook.SaveAs(dialog.FileName, mMissingValue, mMissingValue, mMissingValue, mMissingValue, mMissingValue, Excel.XlSaveAsAccessMode.xlNoChange, mMissingValue, mMissingValue, mMissingValue, mMissingValue, mMissingValue);
 							Log("Saved streamed data to file: " + dialog.FileName);
 						}
 					}
-					mExcelWorkBook.Close(false, misValue, misValue);
+					mExcelWorkBook.Close(false, mMissingValue, mMissingValue);
 					mExcelApp.Quit();
 					mExcelWorkSheet = null;
 					mExcelWorkBook = null;

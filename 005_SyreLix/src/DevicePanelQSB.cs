@@ -81,7 +81,7 @@ namespace SyreLix
         /// Passed to Excel interop calls for optional COM parameters that are left at their
         /// defaults.
         /// </summary>
-        private readonly object misValue = global::System.Reflection.Missing.Value;
+        private readonly object mMissingValue = global::System.Reflection.Missing.Value;
 
         private Boolean mPollingTimerEnabled = true;
         private Int32 mPollingTimerInterval = 50;
@@ -90,7 +90,7 @@ namespace SyreLix
         private string mLogFileName = string.Empty;
         private Boolean mStreamingCancelled;
         private Boolean mStreamingToExcel;
-        private DateTime mApplicationStartTimeStamp;
+        private DateTime mPanelLoadTimeStamp;
         private Excel.Application mExcelApp;
         private Excel.Workbook mExcelWorkBook;
         private Excel.Worksheet mExcelWorkSheet;
@@ -593,7 +593,7 @@ namespace SyreLix
         private void DevicePanelQSB_Load(object sender, EventArgs e)
         {
             // Marks when the panel was loaded, not when the device was opened.
-            mApplicationStartTimeStamp = DateTime.Now;
+            mPanelLoadTimeStamp = DateTime.Now;
 
             // The queues are created before the device events are hooked below, so they exist
             // before any of those handlers can run.

@@ -334,7 +334,7 @@ namespace SyreLix
             this.tabConfiguration.SelectedIndex = 0;
             this.tabConfiguration.Size = new System.Drawing.Size(651, 500);
             this.tabConfiguration.TabIndex = 0;
-            this.tabConfiguration.SelectedIndexChanged += new System.EventHandler(this.tabControl3_SelectedIndexChanged);
+            this.tabConfiguration.SelectedIndexChanged += new System.EventHandler(this.tabConfiguration_SelectedIndexChanged);
             //
             // tabEncoder
             //

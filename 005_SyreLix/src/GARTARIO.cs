@@ -292,8 +292,8 @@ namespace SyreLix
             add
             {
                 AnalogChangeEvent += value;
-                OnRegisterValueChanged -= QSBDigitalIO_OnRegisterValueChanged;
-                OnRegisterValueChanged += QSBDigitalIO_OnRegisterValueChanged;
+                OnRegisterValueChanged -= QSB_I_OnRegisterValueChanged;
+                OnRegisterValueChanged += QSB_I_OnRegisterValueChanged;
                 // The analog reading is carried in the ReadEncoder register on this model.
                 // Streaming that register is what makes register-change events arrive at all.
                 StreamRegister(StreamableRegister.ReadEncoder);
@@ -304,7 +304,7 @@ namespace SyreLix
                 // This only detaches handlers. The streaming request made in add is not withdrawn
                 // here.
                 if (AnalogChangeEvent == null)
-                    OnRegisterValueChanged -= QSBDigitalIO_OnRegisterValueChanged;
+                    OnRegisterValueChanged -= QSB_I_OnRegisterValueChanged;
             }
         }
 
@@ -312,7 +312,7 @@ namespace SyreLix
         /// This receives every streamed register change. Only ReadEncoder changes are passed on, so
         /// other streamed registers never raise OnAnalogChange.
         /// </summary>
-        private void QSBDigitalIO_OnRegisterValueChanged(object sender, RegisterChangeEventArgs args)
+        private void QSB_I_OnRegisterValueChanged(object sender, RegisterChangeEventArgs args)
         {
             if (args.Register == (byte)Register.ReadEncoder)
             {

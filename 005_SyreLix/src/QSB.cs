@@ -604,7 +604,7 @@ namespace SyreLix {
       {
         const byte CBUS_BIT_BANG_MODE = 0x20;
         byte bitMode = 0x00;      // 0x00 Configurate IO pin mode to reset
-        byte outputDisableMask = 0x00;
+        byte pinStates = 0x00;
         // Pins selected by 0x77 are set as outputs before the input levels are sampled.
         byte directionMask = 0x77;
 
@@ -617,7 +617,7 @@ namespace SyreLix {
             // Gives the pins time to settle after changing mode before they are read.
             Thread.Sleep(250);
 
-            status = MyFTDI.GetPinStates(ref outputDisableMask);
+            status = MyFTDI.GetPinStates(ref pinStates);
             if (status == FTDI.FT_STATUS.FT_OK)
             {
               // Restores the pin mode to reset before the version is taken from the sampled bits.
@@ -627,7 +627,7 @@ namespace SyreLix {
               {
                 // Only the low three pins are used and are read inverted, so sampled bits 0b101
                 // give 7 - 5 = 2, then 3 after the increment below.
-                version = 0x07 - (outputDisableMask & 0x07);
+                version = 0x07 - (pinStates & 0x07);
               }
             }
           }
@@ -943,7 +943,7 @@ namespace SyreLix {
     /// Filled and drained only on the listener thread, so events are raised outside the input queue
     /// lock.
     /// </summary>
-    private readonly Queue<Transaction> mTranactionsToBePosted = new Queue<Transaction>();
+    private readonly Queue<Transaction> mTransactionsToBePosted = new Queue<Transaction>();
     private Thread mThreadedListener = null;
     private bool mKeepThreadRunning = false;
     private Transaction mRequest;
@@ -982,9 +982,9 @@ namespace SyreLix {
 
     private void ProcessNotifications()
     {
-      while (mTranactionsToBePosted.Count > 0)
+      while (mTransactionsToBePosted.Count > 0)
       {
-        Transaction transaction = mTranactionsToBePosted.Dequeue();
+        Transaction transaction = mTransactionsToBePosted.Dequeue();
         PostRegisterValueChange(transaction);
         PostDataReceived(transaction.Data);
       }
@@ -1027,7 +1027,7 @@ namespace SyreLix {
               // Every reply is queued for events, matched or not, as long as someone listens.
               if ((OnRegisterValueChanged != null) || (OnDataReceived != null))
               {
-                mTranactionsToBePosted.Enqueue(reply);
+                mTransactionsToBePosted.Enqueue(reply);
               }
 
               // Stops draining once the port closes so the loop cannot spin on a dead connection.
@@ -1084,7 +1084,7 @@ namespace SyreLix {
     private void Listen(object objQSB)
     {
       QSB thisQSB = (QSB)objQSB;
-      Int32 listenCount = 0;
+      Int32 errorCount = 0;
       while (thisQSB.mKeepThreadRunning)
       {
         try
@@ -1094,11 +1094,11 @@ namespace SyreLix {
           // The timeout makes the loop recheck mKeepThreadRunning at least once per second,
           // bounding the time StopListening waits.
           mDataReadyWaitHandle.WaitOne(DEFAULT_TIME_OUT, true);
-          listenCount = 0;
+          errorCount = 0;
         }
         catch (Exception)
         {
-          listenCount++;
+          errorCount++;
         }
       }
     }

@@ -396,10 +396,10 @@ namespace SyreLix
         public void SetCounterMode(CounterMode mode)
         {
             UInt32 val = mQSB.ReadRegister(QSB.Register.CounterMode0);
-            UInt32 newMode = val & ~(UInt32)0x0C;
-            newMode |= (uint)mode << 2;
-            if (newMode != val)
-                mQSB.WriteRegister(QSB.Register.CounterMode0, newMode);
+            UInt32 newVal = val & ~(UInt32)0x0C;
+            newVal |= (uint)mode << 2;
+            if (newVal != val)
+                mQSB.WriteRegister(QSB.Register.CounterMode0, newVal);
         }
 
         public UInt32 GetMatch()
@@ -474,10 +474,10 @@ namespace SyreLix
         public void SetDirection(EncoderDirection direction)
         {
             UInt32 val = mQSB.ReadRegister(QSB.Register.CounterMode1);
-            EncoderDirection curDir = ((val & 0x100) == 0) ? EncoderDirection.Backwards : EncoderDirection.Forwards;
+            EncoderDirection currentDirection = ((val & 0x100) == 0) ? EncoderDirection.Backwards : EncoderDirection.Forwards;
 
             // Writes only when the direction actually changes.
-            if (direction != curDir)
+            if (direction != currentDirection)
             {
                 if (direction == EncoderDirection.Forwards)
                     val |= 0x100;

@@ -105,10 +105,10 @@ namespace SyreLix
         {
             // Casting a negative int to UInt64 sign-extends, and adding 2^32 wraps back to the
             // 32-bit two's complement; example: -5 becomes 0xFFFFFFFB.
-            UInt64 sval = (UInt64)jogRate;
-            UInt64 neg = (UInt64)UInt32.MaxValue;
-            ++neg;
-            UInt32 val = (jogRate < 0) ? (UInt32)(neg + sval) : (UInt32)sval;
+            UInt64 jogRate64bit = (UInt64)jogRate;
+            UInt64 twoToThe32 = (UInt64)UInt32.MaxValue;
+            ++twoToThe32;
+            UInt32 val = (jogRate < 0) ? (UInt32)(twoToThe32 + jogRate64bit) : (UInt32)jogRate64bit;
             mQSB.WriteRegister(QSB.Register.JogRate, val);
         }
 
