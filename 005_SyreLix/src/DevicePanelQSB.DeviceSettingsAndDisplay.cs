@@ -56,8 +56,7 @@ namespace SyreLix
 		public static DevicePanelSettingsQSB XmlRead(QSB device)
 		{
 			string fileName = GetSettingsFileName(device);
-			DevicePanelSettingsQSB settings = XmlRead<DevicePanelSettingsQSB>(fileName);
-			return settings;
+			return XmlRead<DevicePanelSettingsQSB>(fileName);
 		}
 	}
 
@@ -182,7 +181,7 @@ namespace SyreLix
 
 						// Force a display change the first time in,
 						// so some change happens to the count or position display.
-						mLastCountRead = mCountRead + (uint)1;
+						mLastCountRead = mCountRead + 1;
 						// Ensure preset matches target
 						mPresetValue = mEncoder.GetPreset();
 						txtPresetMatchRegister.Text = mPresetValue.ToString();
@@ -432,7 +431,7 @@ namespace SyreLix
 					settings.DialDisplayMode = optCount.Checked ? DialDisplayMode.Count : DialDisplayMode.Speed;
 				}
 				// Text that does not parse saves LOGGING_REFRESH_INTERVAL as the dial maximum.
-				settings.DialMaxValue = (uint)(uint.TryParse(txtMaxDialValue.Text, out uint value) ? (int)value : LOGGING_REFRESH_INTERVAL);
+				settings.DialMaxValue = uint.TryParse(txtMaxDialValue.Text, out uint value) ? value : LOGGING_REFRESH_INTERVAL;
 
 				if (optCounterUpdateDisabled.Checked)
 				{
@@ -470,7 +469,7 @@ namespace SyreLix
 				settings.OptionJogMode = optJog.Checked;
 
 				settings.LogFileName = txtLogFileName.Text;
-				settings.SamplesToCollect = (uint)nudSamplesToCollect.Value; ;
+				settings.SamplesToCollect = (uint)nudSamplesToCollect.Value;
 				settings.OutputIntervalRate = (uint)nudSamplingPeriod.Value;
 				settings.EncoderCountThreshold = (uint)nudEncoderCountThreshold.Value;
 				settings.ShowDial = chkDisplayDialGauge.Checked;
@@ -714,7 +713,7 @@ namespace SyreLix
 					}
 					else
 					{
-						if (chkStreamToExcel.Checked && ((chkStreamEncoderChangeToExcel.Checked && Math.Abs(mCountReadDifference) >= (long)mCountChangeThreshold)
+						if (chkStreamToExcel.Checked && ((chkStreamEncoderChangeToExcel.Checked && Math.Abs(mCountReadDifference) >= mCountChangeThreshold)
 							|| (chkStreamInputChangeToExcel.Checked && mDigitalIOChanged))
 							&& ContinueStreamingCheck())
 						{
@@ -777,7 +776,7 @@ namespace SyreLix
 				streamData[currentRow, 5] = "TimeDifference(ms)";
 				currentRow++;
 			}
-			streamData[currentRow, 0] = (uint)mSamplesCollected;
+			streamData[currentRow, 0] = mSamplesCollected;
 			streamData[currentRow, 1] = displayedValue;
 			streamData[currentRow, 2] = mEncoderStatus;
 			streamData[currentRow, 3] = (byte)(mIOValue & 0xFF);
@@ -812,8 +811,8 @@ namespace SyreLix
 				if (mCPR > 0)
 				{
 					// Read the revolutions and position by calculating with the CPR
-					calculatedRevolutions = (int)((long)countSigned / mCPR);
-					calculatedPosition = (int)((long)countSigned % mCPR);
+					calculatedRevolutions = (int)(countSigned / mCPR);
+					calculatedPosition = (int)(countSigned % mCPR);
 					lblRevolutions.Text = calculatedRevolutions.ToString();
 					lblCalculatedPosition.Text = calculatedPosition.ToString();
 				}

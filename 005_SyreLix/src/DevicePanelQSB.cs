@@ -625,7 +625,7 @@ namespace SyreLix
             this.cbBaudRateCode.Enabled = (Int32.Parse(this.Device.FirmwareVersion) >= 14);
             this.cbBaudRateCode.SelectedIndexChanged +=cbBaudRateCode_SelectedIndexChanged;
             // Enabled only when the device's runtime type implements IDigitalIO.
-            chkCaptureInputChanges.Enabled = typeof(SyreLix.IDigitalIO).IsAssignableFrom(((QSB)Device).GetType());
+            chkCaptureInputChanges.Enabled = typeof(SyreLix.IDigitalIO).IsAssignableFrom(Device.GetType());
             // A check left over from the designer or from saved settings is cleared, so input
             // changes are never captured on a device without digital I/O.
             if (!chkCaptureInputChanges.Enabled)

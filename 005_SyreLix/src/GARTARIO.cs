@@ -516,7 +516,7 @@ namespace SyreLix
             maxUint32++;
 
             // This is widened to long so the addition below cannot overflow.
-            long jogRate64bit = (long)jogRate;
+            long jogRate64bit = jogRate;
             // Negative rates map to 2^32 + rate, and non-negative rates pass unchanged. For
             // example, -5000 gives 4294962296 = 0xFFFFEC78. The extreme case int.MinValue gives
             // 0x80000000, which still fits in a uint.
@@ -563,7 +563,7 @@ namespace SyreLix
         {
             // Move uses whatever StepsToMove currently holds, so SetStepsToMove has to be written
             // before this command.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Move);
+            WriteRegister(Register.Command, (uint)CommandMask.Move);
         }
 
         /// <summary>
@@ -574,7 +574,7 @@ namespace SyreLix
         {
             // Every motion command goes to the single Command register. Only the mask value
             // distinguishes Stop from Halt, Pause and the rest.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Stop);
+            WriteRegister(Register.Command, (uint)CommandMask.Stop);
         }
 
         /// <summary>
@@ -583,7 +583,7 @@ namespace SyreLix
         /// </summary>
         public void Pause()
         {
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Pause);
+            WriteRegister(Register.Command, (uint)CommandMask.Pause);
         }
 
         /// <summary>
@@ -596,7 +596,7 @@ namespace SyreLix
         {
             // Resume restarts a move or continues a jog. A jog picks up the current JogRate,
             // including its sign.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Resume);
+            WriteRegister(Register.Command, (uint)CommandMask.Resume);
         }
 
         /// <summary>
@@ -607,7 +607,7 @@ namespace SyreLix
         public void Halt()
         {
             // The time this takes to stop depends on the Acceleration register, so set that first.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Halt);
+            WriteRegister(Register.Command, (uint)CommandMask.Halt);
         }
 
         /// <summary>
@@ -619,7 +619,7 @@ namespace SyreLix
         {
             // Jog uses the current JogRate register, and a negative rate written through
             // SetJogRate runs in reverse.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Jog);
+            WriteRegister(Register.Command, (uint)CommandMask.Jog);
         }
 
         /// <summary>
@@ -807,7 +807,7 @@ namespace SyreLix
             // maxUint32 becomes 2^32 = 4294967296, which is why it is held in a long.
             maxUint32++;
 
-            long jogRate64bit = (long)jogRate;
+            long jogRate64bit = jogRate;
             // Negative rates become 2^32 + rate, for example -5000 becomes 4294962296 =
             // 0xFFFFEC78. Non-negative rates are unchanged.
             uint jogRate32bit = (uint)((jogRate < 0) ? ((maxUint32 + jogRate64bit)) : jogRate64bit);
@@ -851,7 +851,7 @@ namespace SyreLix
         public void Move()
         {
             // This runs the StepsToMove value already in the register, so write that value first.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Move);
+            WriteRegister(Register.Command, (uint)CommandMask.Move);
         }
 
         /// <summary>
@@ -861,7 +861,7 @@ namespace SyreLix
         public void Stop()
         {
             // Stop, Halt and Pause differ only in the mask written to the Command register.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Stop);
+            WriteRegister(Register.Command, (uint)CommandMask.Stop);
         }
 
         /// <summary>
@@ -870,7 +870,7 @@ namespace SyreLix
         /// </summary>
         public void Pause()
         {
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Pause);
+            WriteRegister(Register.Command, (uint)CommandMask.Pause);
         }
 
         /// <summary>
@@ -882,7 +882,7 @@ namespace SyreLix
         public void Resume()
         {
             // Resume continues a jog at the current JogRate and restarts a move.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Resume);
+            WriteRegister(Register.Command, (uint)CommandMask.Resume);
         }
 
         /// <summary>
@@ -893,7 +893,7 @@ namespace SyreLix
         public void Halt()
         {
             // The stopping time follows the Acceleration register.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Halt);
+            WriteRegister(Register.Command, (uint)CommandMask.Halt);
         }
 
         /// <summary>
@@ -904,7 +904,7 @@ namespace SyreLix
         public void Jog()
         {
             // This uses the current JogRate, and its sign sets the direction.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Jog);
+            WriteRegister(Register.Command, (uint)CommandMask.Jog);
         }
 
         /// <summary>
@@ -914,7 +914,7 @@ namespace SyreLix
         {
             //Note that this command is different than asserting the motor enable pin, as this
             //command enables control, but does not assert the motor enable pin.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Enable); 
+            WriteRegister(Register.Command, (uint)CommandMask.Enable); 
         }
         /// <summary>
         /// Disables the motor controller.
@@ -923,7 +923,7 @@ namespace SyreLix
         {
             // This is the counterpart of EnableMotorControl and is written to the same Command
             // register.
-            WriteRegister((byte)Register.Command, (uint)CommandMask.Disable);
+            WriteRegister(Register.Command, (uint)CommandMask.Disable);
         }
 
         /// <summary>

@@ -305,7 +305,7 @@ namespace SyreLix {
         // example code 3 gives 0x030A. The host switches its own rate only after the board has
         // been told to change.
         int value = ((int)baudRateCode << 8) | 10;
-        WriteRegister((byte)Register.Command, (uint)value);
+        WriteRegister(Register.Command, (uint)value);
         BaudRate = SerialPortGuard.GetBaudRateFromCode(baudRateCode);
       }
     }
@@ -1247,8 +1247,7 @@ namespace SyreLix {
 
       //We can do this now because we know the name of the device.
       string deviceName = "SyreLix." + product.Replace("-", "_").Trim();
-      IDevice device = (IDevice)Activator.CreateInstance(assembly.GetType(deviceName));
-      return device;
+      return (IDevice)Activator.CreateInstance(assembly.GetType(deviceName));
     }
 
     /// <summary>
@@ -1656,7 +1655,7 @@ namespace SyreLix {
 
       mPanel = new DevicePanelQSB()
       {
-        Device = (IDevice)this
+        Device = this
       };
 
       return mPanel;

@@ -71,7 +71,7 @@ namespace SyreLix
         public UInt32 GetInput()
         {
             // Only the low four bits of the register are kept as inputs, whatever IOBitCount says.
-            return (byte)(mQSB.ReadRegister(QSB.Register.DigitalIO) & 0xF);
+            return mQSB.ReadRegister(QSB.Register.DigitalIO) & 0xF;
         }
 
         public byte GetInput_vb()

@@ -261,12 +261,10 @@ namespace SyreLix
         /// </summary>
         public void SetCount(UInt32 count)
         {
-            // Cast through int and back to uint keeps the same bits, so values above int.MaxValue
-            // survive the round trip.
-            int resolution = (int)GetPreset();
+            uint preset = GetPreset();
             SetPreset(count);
             TransferPresetToCounter();
-            SetPreset((uint)resolution);
+            SetPreset(preset);
         }
 
         public void SetCount_vb(int count)

@@ -106,7 +106,7 @@ namespace SyreLix
             // Casting a negative int to UInt64 sign-extends, and adding 2^32 wraps back to the
             // 32-bit two's complement; example: -5 becomes 0xFFFFFFFB.
             UInt64 jogRate64bit = (UInt64)jogRate;
-            UInt64 twoToThe32 = (UInt64)UInt32.MaxValue;
+            UInt64 twoToThe32 = UInt32.MaxValue;
             ++twoToThe32;
             UInt32 val = (jogRate < 0) ? (UInt32)(twoToThe32 + jogRate64bit) : (UInt32)jogRate64bit;
             mQSB.WriteRegister(QSB.Register.JogRate, val);
@@ -124,32 +124,32 @@ namespace SyreLix
         public void Move()
         {
             // Command codes: 0x04 stop, 0x05 halt, 0x06 pause, 0x07 resume, 0x08 move, 0x09 jog.
-            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x08);
+            mQSB.WriteRegister(QSB.Register.MotorControl, 0x08);
         }
 
         public void Stop()
         {
-            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x04);
+            mQSB.WriteRegister(QSB.Register.MotorControl, 0x04);
         }
 
         public void Pause()
         {
-            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x06);
+            mQSB.WriteRegister(QSB.Register.MotorControl, 0x06);
         }
 
         public void Resume()
         {
-            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x07);
+            mQSB.WriteRegister(QSB.Register.MotorControl, 0x07);
         }
 
         public void Halt()
         {
-            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x05);
+            mQSB.WriteRegister(QSB.Register.MotorControl, 0x05);
         }
 
         public void Jog()
         {
-            mQSB.WriteRegister((byte)QSB.Register.MotorControl, 0x09);
+            mQSB.WriteRegister(QSB.Register.MotorControl, 0x09);
         }
 
         #endregion

@@ -103,8 +103,7 @@ namespace QSB_HelloWorld
         static double GetMicroseconds()
         {
             double timestamp = System.Diagnostics.Stopwatch.GetTimestamp ();
-            double microseconds = (double) (timestamp * 1000000.0) / (double) System.Diagnostics.Stopwatch.Frequency;
-            return microseconds;
+            return timestamp * 1000000.0 / System.Diagnostics.Stopwatch.Frequency;
         }
 
         static double GetMilliseconds()
@@ -112,7 +111,7 @@ namespace QSB_HelloWorld
             double timestamp = System.Diagnostics.Stopwatch.GetTimestamp();
             // Ticks are scaled to microseconds first; at a 10 MHz frequency, 25,000,000 ticks give
             // 2,500,000 us, returned as 2500 ms.
-            double microseconds = (double)(timestamp * 1000000.0) / (double)System.Diagnostics.Stopwatch.Frequency;
+            double microseconds = timestamp * 1000000.0 / System.Diagnostics.Stopwatch.Frequency;
             return microseconds/1000.0;
         }
 
