@@ -113,7 +113,7 @@ namespace SyreLix
 					{
 						// In quadrature mode the preset comes back from register 8 before the dial
 						// maximum is set.
-						mPresetValue = mRegister.ReadRegister(8);
+						mPresetValue = mRegister.ReadRegister((byte)QSB.Register.PresetMatch);
 						SetMaxCount(0);
 					}
 					if (optEncoderModePWM.Checked)
@@ -410,7 +410,7 @@ namespace SyreLix
 
 					// Encoder mode register values used by this panel are 0 for quadrature, 1 for
 					// PWM and 2 for analog.
-					mRegister.WriteRegister((byte)QSB.Register.EncoderMode, 0);
+					mRegister.WriteRegister((byte)QSB.Register.EncoderMode, (uint)QSB.EncoderMode.Quadrature);
 					SetMaxCount(0);
 				}
 				catch (System.Exception ex)
@@ -438,7 +438,7 @@ namespace SyreLix
 					panelPWMResolution.Visible = true;
 					mDisplayUnits = "PWM";
 
-					mRegister.WriteRegister((byte)QSB.Register.EncoderMode, 1);
+					mRegister.WriteRegister((byte)QSB.Register.EncoderMode, (uint)QSB.EncoderMode.PWM);
 					mEncoderMode = mRegister.ReadRegister((byte)QSB.Register.EncoderMode);
 					SetMaxCount(0);
 				}
@@ -475,9 +475,9 @@ namespace SyreLix
 					aGauge1.Cap_Idx = 0;
 					// The dial maximum is set to 5 only when it differs, then to 0 after the mode
 					// register write.
-					if (mMaxCount != 5) SetMaxCount(5);
+					if (mMaxCount != DEFAULT_MAX_DIAL_VOLTAGE) SetMaxCount(DEFAULT_MAX_DIAL_VOLTAGE);
 
-					mRegister.WriteRegister((byte)QSB.Register.EncoderMode, 2);
+					mRegister.WriteRegister((byte)QSB.Register.EncoderMode, (uint)QSB.EncoderMode.Analog);
 					SetMaxCount(0);
 				}
 				catch (System.Exception ex)
@@ -765,7 +765,7 @@ namespace SyreLix
 							// A threshold of 0 with a sampling period of 65 is set before
 							// streaming starts, so the stream uses these values.
 							nudEncoderCountThreshold.Value = 0;
-							nudSamplingPeriod.Value = 65;
+							nudSamplingPeriod.Value = DEFAULT_STREAMING_INTERVAL;
 							StreamEncoderCount();
 							UpdatePreset();
 							optPollCounter.Enabled = false;

@@ -301,7 +301,7 @@ namespace SyreLix
 			{
 				DevicePanelSettingsQSB settings = DevicePanelSettingsQSB.XmlRead((QSB)Device);
 
-				txtDescription.Text = String.IsNullOrWhiteSpace(settings.Description) ? "<Enter Description>" : settings.Description;
+				txtDescription.Text = String.IsNullOrWhiteSpace(settings.Description) ? DevicePanelSettings.DEFAULT_DESCRIPTION : settings.Description;
 
 				switch (settings.DialDisplayMode)
 				{
@@ -373,7 +373,7 @@ namespace SyreLix
 				nudJogRate.Value = settings.MotorJogRate;
 				optJog.Checked = settings.OptionJogMode;
 
-				txtLogFileName.Text = String.IsNullOrWhiteSpace(settings.LogFileName) ? "<Enter Filename>" : settings.LogFileName;
+				txtLogFileName.Text = String.IsNullOrWhiteSpace(settings.LogFileName) ? LOG_FILE_PROMPT : settings.LogFileName;
 				nudSamplesToCollect.Value = settings.SamplesToCollect;
 				nudSamplingPeriod.Value = settings.OutputIntervalRate;
 				nudEncoderCountThreshold.Value = settings.EncoderCountThreshold;
@@ -694,7 +694,7 @@ namespace SyreLix
 					// Converts the timestamp difference to minutes at 3.255208e-05 (1/30720) minutes
 					// per tick of 1/512 s, so 30720 ticks give 1.0 minute. Math.Abs keeps the
 					// interval positive even when the timestamp wraps.
-					double minutes = Math.Abs(mTimeReadDifference) * 3.255208e-05f;
+					double minutes = Math.Abs(mTimeReadDifference) * QSB.TIMESTAMP_INTERVAL_IN_MINUTES;
 
 					// read in the difference in counts
 					double countReadDifference = Math.Abs(mCountReadDifference);
@@ -758,12 +758,12 @@ namespace SyreLix
 			// one row, shifted down by one to sit below the header.
 			int totalRows = (mSamplesCollected == 1) ? 2 : 1;
 			int currentRow = 0;
-			object[,] streamData = new object[totalRows, 6];
+			object[,] streamData = new object[totalRows, DATA_COLLECTION_COLUMN_COUNT];
 
 			// The timestamp difference is scaled by 1.953125 to give milliseconds, so a difference
 			// of 512 gives 1000 ms. The first write after a reset of mLastExcelWriteTime reports
 			// 0.
-			double timeDifference = (mLastExcelWriteTime == 0) ? 0 : Math.Abs((long)(timeStamp - mLastExcelWriteTime)) * 1.953125;
+			double timeDifference = (mLastExcelWriteTime == 0) ? 0 : Math.Abs((long)(timeStamp - mLastExcelWriteTime)) * QSB.TIME_STAMP_INTERVAL_MS;
 			String displayedValue = GetDisplayValue();
 
 			if (totalRows > 1)
@@ -824,7 +824,7 @@ namespace SyreLix
 
 				if (optSpeed.Checked)
 				{
-					double minutes = Math.Abs(mTimeReadDifference) * 3.255208e-05f;
+					double minutes = Math.Abs(mTimeReadDifference) * QSB.TIMESTAMP_INTERVAL_IN_MINUTES;
 
 					// read in the difference in counts
 					double countReadDifference = Math.Abs(mCountReadDifference);
@@ -874,13 +874,13 @@ namespace SyreLix
 				// use the preset value
 				if (optEncoderModePWM.Checked)
 				{
-					mPresetValue = (uint)((((string)optEncoderModePWM.Tag == PWM_10_BIT_RESOLUTION) ? 1023 : 4095));
+					mPresetValue = ((string)optEncoderModePWM.Tag == PWM_10_BIT_RESOLUTION) ? MAX_TEN_BIT_VALUE : MAX_TWELVE_BIT_VALUE;
 				}
 				else if (optEncoderModeAnalog.Checked)
 				{
 					// Analog mode fixes the dial at 5 with a preset of 4.
 					mPresetValue = 4;
-					mMaxCount = 5;
+					mMaxCount = DEFAULT_MAX_DIAL_VOLTAGE;
 				}
 				else if (optAngle.Checked)
 				{
@@ -982,11 +982,10 @@ namespace SyreLix
 				UpdateIndexConfigControls((IndexConfiguration)indexConfiguration);
 
 				byte synchronousIndexConfiguration = (byte)((counterModeRegister0 & (uint)QSB.CounterMode.SynchronousIndexConfigurationMask));
-				// The synchronous index flag is tested as 0x40, and Checked is set only when it
-				// differs, so no change event fires without need.
-				if (chkIndexSynchronous.Checked != (synchronousIndexConfiguration == 0x40))
+				// Checked is set only when it differs, so no change event fires without need.
+				if (chkIndexSynchronous.Checked != (synchronousIndexConfiguration == (uint)QSB.CounterMode.SynchronousIndexConfigurationMask))
 				{
-					chkIndexSynchronous.Checked = (synchronousIndexConfiguration == 0x40);
+					chkIndexSynchronous.Checked = (synchronousIndexConfiguration == (uint)QSB.CounterMode.SynchronousIndexConfigurationMask);
 				}
 
 				SetMaxCount(0);
@@ -1127,10 +1126,9 @@ namespace SyreLix
 
 				// Output Triggers Control Octets
 				byte triggerIndexPulse = (byte)((counterModeRegister1 & (uint)QSB.CounterMode.TriggerIndexPulse));
-				// The trigger-on-index bit is compared against 0x10 directly.
-				if (chkTriggerOnIndex.Checked != (triggerIndexPulse == 0x10))
+				if (chkTriggerOnIndex.Checked != (triggerIndexPulse == (uint)QSB.CounterMode.TriggerIndexPulse))
 				{
-					chkTriggerOnIndex.Checked = (triggerIndexPulse == 0x10);
+					chkTriggerOnIndex.Checked = (triggerIndexPulse == (uint)QSB.CounterMode.TriggerIndexPulse);
 				}
 
 				byte triggerOnMatch = (byte)((counterModeRegister1 & (uint)QSB.CounterMode.TriggerOnMatch));
@@ -1184,7 +1182,7 @@ namespace SyreLix
 		public override string GetDescription()
 		{
 			// The placeholder description is left out of the text.
-			return Device + ((txtDescription.Text.Contains("<Enter Description>")) ? "" : " - " + txtDescription.Text);
+			return Device + ((txtDescription.Text.Contains(DevicePanelSettings.DEFAULT_DESCRIPTION)) ? "" : " - " + txtDescription.Text);
 		}
 		#endregion Description
 		#region Tabs

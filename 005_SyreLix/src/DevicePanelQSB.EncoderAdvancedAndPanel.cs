@@ -246,7 +246,7 @@ namespace SyreLix
 			}
 			else if (optEncoderModeAnalog.Checked)
 			{
-				threshold = threshold * MAX_TEN_BIT_VALUE / 5;
+				threshold = threshold * MAX_TEN_BIT_VALUE / DEFAULT_MAX_DIAL_VOLTAGE;
 			}
 			mCountChangeThreshold = (uint)Math.Round(threshold);
 			return mCountChangeThreshold;

@@ -29,7 +29,7 @@ namespace SyreLix
         /// Initializes a new instance of the QSB_D class.
         /// </summary>
         public QSB_D()
-            : this("COM1")
+            : this(DEFAULT_COM_PORT)
         {
         }
 
@@ -658,7 +658,7 @@ namespace SyreLix
         /// The default port is COM1, passed down through QSB_D and QSB_S to QSB.
         /// </summary>
         public QSB_M()
-            : this("COM1")
+            : this(DEFAULT_COM_PORT)
         {
         }
 
@@ -957,7 +957,7 @@ namespace SyreLix
         private QSBEncoder[] mEncoder;
 
         public QSB_S()
-            : this("COM1")
+            : this(DEFAULT_COM_PORT)
         {
         }
 

@@ -1942,10 +1942,10 @@ namespace SyreLix {
       out bool includeTimeStamp, out bool includeSpacesBetweenFields)
     {
       UInt32 response = ReadRegister(Register.ResponseFormat);
-      includeLineFeed = ((response & 1u) == 1u);
-      includeCarriageReturn = ((response & 2u) == 2u);
-      includeTimeStamp = ((response & 4u) == 4u);
-      includeSpacesBetweenFields = ((response & 8u) == 8u);
+      includeLineFeed = ((response & (uint)ResponseFormatFlags.lineFeed) == (uint)ResponseFormatFlags.lineFeed);
+      includeCarriageReturn = ((response & (uint)ResponseFormatFlags.carriageReturn) == (uint)ResponseFormatFlags.carriageReturn);
+      includeTimeStamp = ((response & (uint)ResponseFormatFlags.timeStamp) == (uint)ResponseFormatFlags.timeStamp);
+      includeSpacesBetweenFields = ((response & (uint)ResponseFormatFlags.spaceBetweenFields) == (uint)ResponseFormatFlags.spaceBetweenFields);
     }
 
     public void SetResponseFormat(bool includeLineFeed, bool includeCarriageReturn, bool includeTimeStamp,

@@ -68,7 +68,7 @@ namespace SyreLix
         public void ClearStatus()
         {
             // Writing 3 to Clear clears the status; writing 2 resets only the count.
-            mQSB.WriteRegister(QSB.Register.Clear, 3);
+            mQSB.WriteRegister(QSB.Register.Clear, (uint)QSB.ClearableRegister.EncoderStatus);
         }
 
         public UInt32 GetEncoderOutputLatch()
@@ -274,7 +274,7 @@ namespace SyreLix
 
         public void ResetCount()
         {
-            mQSB.WriteRegister(QSB.Register.Clear, 2);
+            mQSB.WriteRegister(QSB.Register.Clear, (uint)QSB.ClearableRegister.EncoderCounter);
         }
 
         /// <summary>
@@ -304,12 +304,12 @@ namespace SyreLix
         public void TransferPresetToCounter()
         {
             // Load command 0 copies preset into counter; 1 copies counter into the output latch.
-            mQSB.WriteRegister(QSB.Register.Load, 0);
+            mQSB.WriteRegister(QSB.Register.Load, (uint)QSB.LoadableRegister.presetMatchToEncoderCounter);
         }
 
         public void TransferCounterToOutputLatch()
         {
-            mQSB.WriteRegister(QSB.Register.Load, 1);
+            mQSB.WriteRegister(QSB.Register.Load, (uint)QSB.LoadableRegister.encoderCounterToEncoderOutputLatch);
         }
 
         public QSB.EncoderMode GetEncoderMode()

@@ -124,32 +124,32 @@ namespace SyreLix
         public void Move()
         {
             // Command codes: 0x04 stop, 0x05 halt, 0x06 pause, 0x07 resume, 0x08 move, 0x09 jog.
-            mQSB.WriteRegister(QSB.Register.MotorControl, 0x08);
+            mQSB.WriteRegister(QSB.Register.MotorControl, (uint)CommandMask.Move);
         }
 
         public void Stop()
         {
-            mQSB.WriteRegister(QSB.Register.MotorControl, 0x04);
+            mQSB.WriteRegister(QSB.Register.MotorControl, (uint)CommandMask.Stop);
         }
 
         public void Pause()
         {
-            mQSB.WriteRegister(QSB.Register.MotorControl, 0x06);
+            mQSB.WriteRegister(QSB.Register.MotorControl, (uint)CommandMask.Pause);
         }
 
         public void Resume()
         {
-            mQSB.WriteRegister(QSB.Register.MotorControl, 0x07);
+            mQSB.WriteRegister(QSB.Register.MotorControl, (uint)CommandMask.Resume);
         }
 
         public void Halt()
         {
-            mQSB.WriteRegister(QSB.Register.MotorControl, 0x05);
+            mQSB.WriteRegister(QSB.Register.MotorControl, (uint)CommandMask.Halt);
         }
 
         public void Jog()
         {
-            mQSB.WriteRegister(QSB.Register.MotorControl, 0x09);
+            mQSB.WriteRegister(QSB.Register.MotorControl, (uint)CommandMask.Jog);
         }
 
         #endregion
