@@ -233,7 +233,7 @@ namespace SyreLix
 				UpdateLogTime();
 
 				// Display update occurs with new state values read from the hardware.
-				mPollingTimerEnabled = true;
+				mPollingEnabled = true;
 				RefreshTimer.Enabled = true;
 			}
 			catch (Exception ex)
@@ -534,7 +534,7 @@ namespace SyreLix
 		private void DevicePanelQSB_OnClosed(object sender, EventArgs e)
 		{
 			// Stop polling
-			mPollingTimerEnabled = false;
+			mPollingEnabled = false;
 			RefreshTimer.Enabled = false;
 
 			if (mThreadedPolling != null)

@@ -335,7 +335,7 @@ namespace SyreLix
 
 		private void nudPollRateInterval_ValueChanged(object sender, EventArgs e)
 		{
-			mPollingTimerInterval = (int)nudPollRateInterval.Value;
+			mPollingInterval = (int)nudPollRateInterval.Value;
 		}
 
 		private void nudRefreshDisplayInterval_ValueChanged(object sender, EventArgs e)

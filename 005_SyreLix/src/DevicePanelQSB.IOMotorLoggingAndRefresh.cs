@@ -770,7 +770,7 @@ namespace SyreLix
 		/// </summary>
 		private void PollingThread()
 		{
-			while (mPollingTimerEnabled)
+			while (mPollingEnabled)
 			{
 				try
 				{
@@ -793,7 +793,7 @@ namespace SyreLix
 				{
 					LogException(ex, "PollingThread");
 				}
-				Thread.Sleep(mPollingTimerInterval);
+				Thread.Sleep(mPollingInterval);
 			}
 		}
 		#endregion

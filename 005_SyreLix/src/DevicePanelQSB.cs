@@ -83,8 +83,8 @@ namespace SyreLix
         /// </summary>
         private readonly object mMissingValue = global::System.Reflection.Missing.Value;
 
-        private Boolean mPollingTimerEnabled = true;
-        private Int32 mPollingTimerInterval = 50;
+        private Boolean mPollingEnabled = true;
+        private Int32 mPollingInterval = 50;
         private Boolean mDigitalIOChanged = false;
         private Boolean mEncoderStatusChanged = false;
         private string mLogFileName = string.Empty;
