@@ -632,7 +632,7 @@ namespace SyreLix
 					// changes drive logging and spreadsheet output.
 					if (args.Source == RegisterChangeSource.PollRead)
 						break;
-					mDigitalIOChanged = (mIOValue != args.Value) ? true : false;
+					mDigitalIOChanged = mIOValue != args.Value;
 					mIOValue = args.Value;
 					// we have all the data necessary for logging if the logging background worker is running
 					if (mLoggingBackgroundWorker.IsBusy)
@@ -649,7 +649,7 @@ namespace SyreLix
 				case QSB.Register.EncoderStatus:
 					// Only the low byte of the value is kept as the encoder status.
 					byte status = (byte)(args.Value & 0xFF);
-					mEncoderStatusChanged = (mEncoderStatus != status) ? true : false;
+					mEncoderStatusChanged = mEncoderStatus != status;
 					mEncoderStatus = status;
 					// we have all the data necessary for logging if the logging background worker is running
 					if (mLoggingBackgroundWorker.IsBusy)
@@ -675,7 +675,7 @@ namespace SyreLix
 						mCountRead = args.Value & MAX_TEN_BIT_VALUE;
 						mTimeRead = (uint)args.HighResTimeStamp;
 
-						mDigitalIOChanged = (mIOValue != args.Input) ? true : false;
+						mDigitalIOChanged = mIOValue != args.Input;
 						mLastIOValue = mIOValue;
 						mIOValue = args.Input;
 					}
