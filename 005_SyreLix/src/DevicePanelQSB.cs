@@ -81,16 +81,16 @@ namespace SyreLix
         /// Passed to Excel interop calls for optional COM parameters that are left at their
         /// defaults.
         /// </summary>
-        private readonly object misValue = global::System.Reflection.Missing.Value;
+        private readonly object mMissingValue = global::System.Reflection.Missing.Value;
 
-        private Boolean mPollingTimerEnabled = true;
-        private Int32 mPollingTimerInterval = 50;
+        private Boolean mPollingEnabled = true;
+        private Int32 mPollingInterval = 50;
         private Boolean mDigitalIOChanged = false;
         private Boolean mEncoderStatusChanged = false;
         private string mLogFileName = string.Empty;
         private Boolean mStreamingCancelled;
         private Boolean mStreamingToExcel;
-        private DateTime mApplicationStartTimeStamp;
+        private DateTime mPanelLoadTimeStamp;
         private Excel.Application mExcelApp;
         private Excel.Workbook mExcelWorkBook;
         private Excel.Worksheet mExcelWorkSheet;
@@ -593,7 +593,7 @@ namespace SyreLix
         private void DevicePanelQSB_Load(object sender, EventArgs e)
         {
             // Marks when the panel was loaded, not when the device was opened.
-            mApplicationStartTimeStamp = DateTime.Now;
+            mPanelLoadTimeStamp = DateTime.Now;
 
             // The queues are created before the device events are hooked below, so they exist
             // before any of those handlers can run.
@@ -625,7 +625,7 @@ namespace SyreLix
             this.cbBaudRateCode.Enabled = (Int32.Parse(this.Device.FirmwareVersion) >= 14);
             this.cbBaudRateCode.SelectedIndexChanged +=cbBaudRateCode_SelectedIndexChanged;
             // Enabled only when the device's runtime type implements IDigitalIO.
-            chkCaptureInputChanges.Enabled = typeof(SyreLix.IDigitalIO).IsAssignableFrom(((QSB)Device).GetType());
+            chkCaptureInputChanges.Enabled = typeof(SyreLix.IDigitalIO).IsAssignableFrom(Device.GetType());
             // A check left over from the designer or from saved settings is cleared, so input
             // changes are never captured on a device without digital I/O.
             if (!chkCaptureInputChanges.Enabled)

@@ -68,7 +68,7 @@ namespace SyreLix
         public void ClearStatus()
         {
             // Writing 3 to Clear clears the status; writing 2 resets only the count.
-            mQSB.WriteRegister(QSB.Register.Clear, 3);
+            mQSB.WriteRegister(QSB.Register.Clear, (uint)QSB.ClearableRegister.EncoderStatus);
         }
 
         public UInt32 GetEncoderOutputLatch()
@@ -261,12 +261,10 @@ namespace SyreLix
         /// </summary>
         public void SetCount(UInt32 count)
         {
-            // Cast through int and back to uint keeps the same bits, so values above int.MaxValue
-            // survive the round trip.
-            int resolution = (int)GetPreset();
+            uint preset = GetPreset();
             SetPreset(count);
             TransferPresetToCounter();
-            SetPreset((uint)resolution);
+            SetPreset(preset);
         }
 
         public void SetCount_vb(int count)
@@ -276,7 +274,7 @@ namespace SyreLix
 
         public void ResetCount()
         {
-            mQSB.WriteRegister(QSB.Register.Clear, 2);
+            mQSB.WriteRegister(QSB.Register.Clear, (uint)QSB.ClearableRegister.EncoderCounter);
         }
 
         /// <summary>
@@ -306,12 +304,12 @@ namespace SyreLix
         public void TransferPresetToCounter()
         {
             // Load command 0 copies preset into counter; 1 copies counter into the output latch.
-            mQSB.WriteRegister(QSB.Register.Load, 0);
+            mQSB.WriteRegister(QSB.Register.Load, (uint)QSB.LoadableRegister.presetMatchToEncoderCounter);
         }
 
         public void TransferCounterToOutputLatch()
         {
-            mQSB.WriteRegister(QSB.Register.Load, 1);
+            mQSB.WriteRegister(QSB.Register.Load, (uint)QSB.LoadableRegister.encoderCounterToEncoderOutputLatch);
         }
 
         public QSB.EncoderMode GetEncoderMode()
@@ -396,10 +394,10 @@ namespace SyreLix
         public void SetCounterMode(CounterMode mode)
         {
             UInt32 val = mQSB.ReadRegister(QSB.Register.CounterMode0);
-            UInt32 newMode = val & ~(UInt32)0x0C;
-            newMode |= (uint)mode << 2;
-            if (newMode != val)
-                mQSB.WriteRegister(QSB.Register.CounterMode0, newMode);
+            UInt32 newVal = val & ~(UInt32)0x0C;
+            newVal |= (uint)mode << 2;
+            if (newVal != val)
+                mQSB.WriteRegister(QSB.Register.CounterMode0, newVal);
         }
 
         public UInt32 GetMatch()
@@ -474,10 +472,10 @@ namespace SyreLix
         public void SetDirection(EncoderDirection direction)
         {
             UInt32 val = mQSB.ReadRegister(QSB.Register.CounterMode1);
-            EncoderDirection curDir = ((val & 0x100) == 0) ? EncoderDirection.Backwards : EncoderDirection.Forwards;
+            EncoderDirection currentDirection = ((val & 0x100) == 0) ? EncoderDirection.Backwards : EncoderDirection.Forwards;
 
             // Writes only when the direction actually changes.
-            if (direction != curDir)
+            if (direction != currentDirection)
             {
                 if (direction == EncoderDirection.Forwards)
                     val |= 0x100;

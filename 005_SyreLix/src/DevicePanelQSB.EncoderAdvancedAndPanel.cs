@@ -246,7 +246,7 @@ namespace SyreLix
 			}
 			else if (optEncoderModeAnalog.Checked)
 			{
-				threshold = threshold * MAX_TEN_BIT_VALUE / 5;
+				threshold = threshold * MAX_TEN_BIT_VALUE / DEFAULT_MAX_DIAL_VOLTAGE;
 			}
 			mCountChangeThreshold = (uint)Math.Round(threshold);
 			return mCountChangeThreshold;
@@ -335,7 +335,7 @@ namespace SyreLix
 
 		private void nudPollRateInterval_ValueChanged(object sender, EventArgs e)
 		{
-			mPollingTimerInterval = (int)nudPollRateInterval.Value;
+			mPollingInterval = (int)nudPollRateInterval.Value;
 		}
 
 		private void nudRefreshDisplayInterval_ValueChanged(object sender, EventArgs e)

@@ -56,8 +56,7 @@ namespace SyreLix
 		public static DevicePanelSettingsQSB XmlRead(QSB device)
 		{
 			string fileName = GetSettingsFileName(device);
-			DevicePanelSettingsQSB settings = XmlRead<DevicePanelSettingsQSB>(fileName);
-			return settings;
+			return XmlRead<DevicePanelSettingsQSB>(fileName);
 		}
 	}
 
@@ -169,20 +168,20 @@ namespace SyreLix
 				{
 					try
 					{
-						uint ctrl_0 = mRegister.ReadRegister((byte)QSB.CommandRegister.CounterMode_1);
-						UpdateCounterModeRegister1Controls(ctrl_0);
+						uint counterModeRegister1 = mRegister.ReadRegister((byte)QSB.CommandRegister.CounterMode_1);
+						UpdateCounterModeRegister1Controls(counterModeRegister1);
 						// Set the encoder mode
 						mEncoderMode = mRegister.ReadRegister((byte)QSB.CommandRegister.MotorSetup);
 						UpdateEncoderMode();
 						// Set counter mode register edit fields
-						uint ctrl_1 = mRegister.ReadRegister((byte)QSB.CommandRegister.CounterMode_0);
-						UpdateCounterModeRegister0Controls(ctrl_1);
+						uint counterModeRegister0 = mRegister.ReadRegister((byte)QSB.CommandRegister.CounterMode_0);
+						UpdateCounterModeRegister0Controls(counterModeRegister0);
 
 						ReadEncoderCountAndStatus();
 
 						// Force a display change the first time in,
 						// so some change happens to the count or position display.
-						mLastCountRead = mCountRead + (uint)1;
+						mLastCountRead = mCountRead + 1;
 						// Ensure preset matches target
 						mPresetValue = mEncoder.GetPreset();
 						txtPresetMatchRegister.Text = mPresetValue.ToString();
@@ -234,7 +233,7 @@ namespace SyreLix
 				UpdateLogTime();
 
 				// Display update occurs with new state values read from the hardware.
-				mPollingTimerEnabled = true;
+				mPollingEnabled = true;
 				RefreshTimer.Enabled = true;
 			}
 			catch (Exception ex)
@@ -302,7 +301,7 @@ namespace SyreLix
 			{
 				DevicePanelSettingsQSB settings = DevicePanelSettingsQSB.XmlRead((QSB)Device);
 
-				txtDescription.Text = String.IsNullOrWhiteSpace(settings.Description) ? "<Enter Description>" : settings.Description;
+				txtDescription.Text = String.IsNullOrWhiteSpace(settings.Description) ? DevicePanelSettings.DEFAULT_DESCRIPTION : settings.Description;
 
 				switch (settings.DialDisplayMode)
 				{
@@ -374,7 +373,7 @@ namespace SyreLix
 				nudJogRate.Value = settings.MotorJogRate;
 				optJog.Checked = settings.OptionJogMode;
 
-				txtLogFileName.Text = String.IsNullOrWhiteSpace(settings.LogFileName) ? "<Enter Filename>" : settings.LogFileName;
+				txtLogFileName.Text = String.IsNullOrWhiteSpace(settings.LogFileName) ? LOG_FILE_PROMPT : settings.LogFileName;
 				nudSamplesToCollect.Value = settings.SamplesToCollect;
 				nudSamplingPeriod.Value = settings.OutputIntervalRate;
 				nudEncoderCountThreshold.Value = settings.EncoderCountThreshold;
@@ -432,7 +431,7 @@ namespace SyreLix
 					settings.DialDisplayMode = optCount.Checked ? DialDisplayMode.Count : DialDisplayMode.Speed;
 				}
 				// Text that does not parse saves LOGGING_REFRESH_INTERVAL as the dial maximum.
-				settings.DialMaxValue = (uint)(uint.TryParse(txtMaxDialValue.Text, out uint value) ? (int)value : LOGGING_REFRESH_INTERVAL);
+				settings.DialMaxValue = uint.TryParse(txtMaxDialValue.Text, out uint value) ? value : LOGGING_REFRESH_INTERVAL;
 
 				if (optCounterUpdateDisabled.Checked)
 				{
@@ -470,7 +469,7 @@ namespace SyreLix
 				settings.OptionJogMode = optJog.Checked;
 
 				settings.LogFileName = txtLogFileName.Text;
-				settings.SamplesToCollect = (uint)nudSamplesToCollect.Value; ;
+				settings.SamplesToCollect = (uint)nudSamplesToCollect.Value;
 				settings.OutputIntervalRate = (uint)nudSamplingPeriod.Value;
 				settings.EncoderCountThreshold = (uint)nudEncoderCountThreshold.Value;
 				settings.ShowDial = chkDisplayDialGauge.Checked;
@@ -535,7 +534,7 @@ namespace SyreLix
 		private void DevicePanelQSB_OnClosed(object sender, EventArgs e)
 		{
 			// Stop polling
-			mPollingTimerEnabled = false;
+			mPollingEnabled = false;
 			RefreshTimer.Enabled = false;
 
 			if (mThreadedPolling != null)
@@ -633,7 +632,7 @@ namespace SyreLix
 					// changes drive logging and spreadsheet output.
 					if (args.Source == RegisterChangeSource.PollRead)
 						break;
-					mDigitalIOChanged = (mIOValue != args.Value) ? true : false;
+					mDigitalIOChanged = mIOValue != args.Value;
 					mIOValue = args.Value;
 					// we have all the data necessary for logging if the logging background worker is running
 					if (mLoggingBackgroundWorker.IsBusy)
@@ -649,9 +648,9 @@ namespace SyreLix
 					break;
 				case QSB.Register.EncoderStatus:
 					// Only the low byte of the value is kept as the encoder status.
-					byte count = (byte)(args.Value & 0xFF);
-					mEncoderStatusChanged = (mEncoderStatus != count) ? true : false;
-					mEncoderStatus = count;
+					byte status = (byte)(args.Value & 0xFF);
+					mEncoderStatusChanged = mEncoderStatus != status;
+					mEncoderStatus = status;
 					// we have all the data necessary for logging if the logging background worker is running
 					if (mLoggingBackgroundWorker.IsBusy)
 					{
@@ -676,7 +675,7 @@ namespace SyreLix
 						mCountRead = args.Value & MAX_TEN_BIT_VALUE;
 						mTimeRead = (uint)args.HighResTimeStamp;
 
-						mDigitalIOChanged = (mIOValue != args.Input) ? true : false;
+						mDigitalIOChanged = mIOValue != args.Input;
 						mLastIOValue = mIOValue;
 						mIOValue = args.Input;
 					}
@@ -695,17 +694,17 @@ namespace SyreLix
 					// Converts the timestamp difference to minutes at 3.255208e-05 (1/30720) minutes
 					// per tick of 1/512 s, so 30720 ticks give 1.0 minute. Math.Abs keeps the
 					// interval positive even when the timestamp wraps.
-					double milliSeconds = Math.Abs(mTimeReadDifference) * 3.255208e-05f;
+					double minutes = Math.Abs(mTimeReadDifference) * QSB.TIMESTAMP_INTERVAL_IN_MINUTES;
 
 					// read in the difference in counts
 					double countReadDifference = Math.Abs(mCountReadDifference);
 
 					// A zero preset or a zero interval leaves mSpeed at its previous value, which
 					// avoids dividing by zero.
-					if ((mPresetValue > 0) && (milliSeconds > 0))
+					if ((mPresetValue > 0) && (minutes > 0))
 					{
 						// calculate the counter revolutions per minute
-						mSpeed = (countReadDifference / mPresetValue) / (milliSeconds);
+						mSpeed = (countReadDifference / mPresetValue) / (minutes);
 					}
 					// check for the logging background worker being busy
 					if (mLoggingBackgroundWorker.IsBusy)
@@ -714,7 +713,7 @@ namespace SyreLix
 					}
 					else
 					{
-						if (chkStreamToExcel.Checked && ((chkStreamEncoderChangeToExcel.Checked && Math.Abs(mCountReadDifference) >= (long)mCountChangeThreshold)
+						if (chkStreamToExcel.Checked && ((chkStreamEncoderChangeToExcel.Checked && Math.Abs(mCountReadDifference) >= mCountChangeThreshold)
 							|| (chkStreamInputChangeToExcel.Checked && mDigitalIOChanged))
 							&& ContinueStreamingCheck())
 						{
@@ -759,33 +758,33 @@ namespace SyreLix
 			// one row, shifted down by one to sit below the header.
 			int totalRows = (mSamplesCollected == 1) ? 2 : 1;
 			int currentRow = 0;
-			object[,] stream_data = new object[totalRows, 6];
+			object[,] streamData = new object[totalRows, DATA_COLLECTION_COLUMN_COUNT];
 
 			// The timestamp difference is scaled by 1.953125 to give milliseconds, so a difference
 			// of 512 gives 1000 ms. The first write after a reset of mLastExcelWriteTime reports
 			// 0.
-			double timeDifference = (mLastExcelWriteTime == 0) ? 0 : Math.Abs((long)(timeStamp - mLastExcelWriteTime)) * 1.953125;
+			double timeDifference = (mLastExcelWriteTime == 0) ? 0 : Math.Abs((long)(timeStamp - mLastExcelWriteTime)) * QSB.TIME_STAMP_INTERVAL_MS;
 			String displayedValue = GetDisplayValue();
 
 			if (totalRows > 1)
 			{
-				stream_data[currentRow, 0] = "Record";
-				stream_data[currentRow, 1] = mDisplayUnits;
-				stream_data[currentRow, 2] = "Status";
-				stream_data[currentRow, 3] = "Input";
-				stream_data[currentRow, 4] = "DateTimeStamp";
-				stream_data[currentRow, 5] = "TimeDifference(ms)";
+				streamData[currentRow, 0] = "Record";
+				streamData[currentRow, 1] = mDisplayUnits;
+				streamData[currentRow, 2] = "Status";
+				streamData[currentRow, 3] = "Input";
+				streamData[currentRow, 4] = "DateTimeStamp";
+				streamData[currentRow, 5] = "TimeDifference(ms)";
 				currentRow++;
 			}
-			stream_data[currentRow, 0] = (uint)mSamplesCollected;
-			stream_data[currentRow, 1] = displayedValue;
-			stream_data[currentRow, 2] = mEncoderStatus;
-			stream_data[currentRow, 3] = (byte)(mIOValue & 0xFF);
-			stream_data[currentRow, 4] = timeStamp;
-			stream_data[currentRow, 5] = timeDifference;
+			streamData[currentRow, 0] = mSamplesCollected;
+			streamData[currentRow, 1] = displayedValue;
+			streamData[currentRow, 2] = mEncoderStatus;
+			streamData[currentRow, 3] = (byte)(mIOValue & 0xFF);
+			streamData[currentRow, 4] = timeStamp;
+			streamData[currentRow, 5] = timeDifference;
 			// Sample 1 starts at row 1, where the header goes. Sample n goes to row n+1, leaving
 			// the header in place.
-			StreamDataToExcel((mSamplesCollected == 1) ? mSamplesCollected : mSamplesCollected + 1, 1, stream_data);
+			StreamDataToExcel((mSamplesCollected == 1) ? mSamplesCollected : mSamplesCollected + 1, 1, streamData);
 			mLastExcelWriteTime = timeStamp;
 		}
 
@@ -802,9 +801,9 @@ namespace SyreLix
 			}
 			else
 			{
-				int mCountSigned = ((int)mCountRead);
+				int countSigned = ((int)mCountRead);
 
-				lblSignedCount.Text = mCountSigned.ToString();
+				lblSignedCount.Text = countSigned.ToString();
 
 				int calculatedRevolutions = 0;
 				int calculatedPosition = 0;
@@ -812,8 +811,8 @@ namespace SyreLix
 				if (mCPR > 0)
 				{
 					// Read the revolutions and position by calculating with the CPR
-					calculatedRevolutions = (int)((long)mCountSigned / mCPR);
-					calculatedPosition = (int)((long)mCountSigned % mCPR);
+					calculatedRevolutions = (int)(countSigned / mCPR);
+					calculatedPosition = (int)(countSigned % mCPR);
 					lblRevolutions.Text = calculatedRevolutions.ToString();
 					lblCalculatedPosition.Text = calculatedPosition.ToString();
 				}
@@ -825,15 +824,15 @@ namespace SyreLix
 
 				if (optSpeed.Checked)
 				{
-					double milliSeconds = Math.Abs(mTimeReadDifference) * 3.255208e-05f;
+					double minutes = Math.Abs(mTimeReadDifference) * QSB.TIMESTAMP_INTERVAL_IN_MINUTES;
 
 					// read in the difference in counts
 					double countReadDifference = Math.Abs(mCountReadDifference);
 
-					if ((mPresetValue > 0) && (milliSeconds > 0))
+					if ((mPresetValue > 0) && (minutes > 0))
 					{
 						// calculate the counter revolutions per minute
-						mSpeed = (countReadDifference / mPresetValue) / (milliSeconds);
+						mSpeed = (countReadDifference / mPresetValue) / (minutes);
 
 						aGauge1.Value = (float)mSpeed;
 						aGauge1.CapText = mSpeed.ToString("F1");
@@ -852,7 +851,7 @@ namespace SyreLix
 					aGauge1.Cap_Idx = 3;
 					aGauge1.CapText = calculatedRevolutions.ToString();
 					aGauge1.Cap_Idx = 4;
-					aGauge1.CapText = mCountSigned.ToString();
+					aGauge1.CapText = countSigned.ToString();
 					aGauge1.Cap_Idx = 0;
 					aGauge1.CapText = calculatedPosition.ToString();
 					aGauge1.Value = calculatedPosition;
@@ -875,13 +874,13 @@ namespace SyreLix
 				// use the preset value
 				if (optEncoderModePWM.Checked)
 				{
-					mPresetValue = (uint)((((string)optEncoderModePWM.Tag == PWM_10_BIT_RESOLUTION) ? 1023 : 4095));
+					mPresetValue = ((string)optEncoderModePWM.Tag == PWM_10_BIT_RESOLUTION) ? MAX_TEN_BIT_VALUE : MAX_TWELVE_BIT_VALUE;
 				}
 				else if (optEncoderModeAnalog.Checked)
 				{
 					// Analog mode fixes the dial at 5 with a preset of 4.
 					mPresetValue = 4;
-					mMaxCount = 5;
+					mMaxCount = DEFAULT_MAX_DIAL_VOLTAGE;
 				}
 				else if (optAngle.Checked)
 				{
@@ -983,11 +982,10 @@ namespace SyreLix
 				UpdateIndexConfigControls((IndexConfiguration)indexConfiguration);
 
 				byte synchronousIndexConfiguration = (byte)((counterModeRegister0 & (uint)QSB.CounterMode.SynchronousIndexConfigurationMask));
-				// The synchronous index flag is tested as 0x40, and Checked is set only when it
-				// differs, so no change event fires without need.
-				if (chkIndexSynchronous.Checked != (synchronousIndexConfiguration == 0x40))
+				// Checked is set only when it differs, so no change event fires without need.
+				if (chkIndexSynchronous.Checked != (synchronousIndexConfiguration == (uint)QSB.CounterMode.SynchronousIndexConfigurationMask))
 				{
-					chkIndexSynchronous.Checked = (synchronousIndexConfiguration == 0x40);
+					chkIndexSynchronous.Checked = (synchronousIndexConfiguration == (uint)QSB.CounterMode.SynchronousIndexConfigurationMask);
 				}
 
 				SetMaxCount(0);
@@ -1112,11 +1110,11 @@ namespace SyreLix
 				mUpdating++;
 
 				// enble/disable counting
-				byte countingEnable = (byte)((counterModeRegister1 & (uint)QSB.CounterMode.CountingDisabled));
+				byte countingDisabled = (byte)((counterModeRegister1 & (uint)QSB.CounterMode.CountingDisabled));
 				// The counter checkbox shows the inverse of the CountingDisabled bit.
-				if (chkCounterEnabled.Checked != !(countingEnable == (uint)QSB.CounterMode.CountingDisabled))
+				if (chkCounterEnabled.Checked != !(countingDisabled == (uint)QSB.CounterMode.CountingDisabled))
 				{
-					chkCounterEnabled.Checked = !(countingEnable == (uint)QSB.CounterMode.CountingDisabled);
+					chkCounterEnabled.Checked = !(countingDisabled == (uint)QSB.CounterMode.CountingDisabled);
 				}
 
 				// Invert Index Octet
@@ -1128,10 +1126,9 @@ namespace SyreLix
 
 				// Output Triggers Control Octets
 				byte triggerIndexPulse = (byte)((counterModeRegister1 & (uint)QSB.CounterMode.TriggerIndexPulse));
-				// The trigger-on-index bit is compared against 0x10 directly.
-				if (chkTriggerOnIndex.Checked != (triggerIndexPulse == 0x10))
+				if (chkTriggerOnIndex.Checked != (triggerIndexPulse == (uint)QSB.CounterMode.TriggerIndexPulse))
 				{
-					chkTriggerOnIndex.Checked = (triggerIndexPulse == 0x10);
+					chkTriggerOnIndex.Checked = (triggerIndexPulse == (uint)QSB.CounterMode.TriggerIndexPulse);
 				}
 
 				byte triggerOnMatch = (byte)((counterModeRegister1 & (uint)QSB.CounterMode.TriggerOnMatch));
@@ -1185,11 +1182,11 @@ namespace SyreLix
 		public override string GetDescription()
 		{
 			// The placeholder description is left out of the text.
-			return Device + ((txtDescription.Text.Contains("<Enter Description>")) ? "" : " - " + txtDescription.Text);
+			return Device + ((txtDescription.Text.Contains(DevicePanelSettings.DEFAULT_DESCRIPTION)) ? "" : " - " + txtDescription.Text);
 		}
 		#endregion Description
 		#region Tabs
-		private void tabControl3_SelectedIndexChanged(object sender, EventArgs e)
+		private void tabConfiguration_SelectedIndexChanged(object sender, EventArgs e)
 		{
 			// Cancel data logging and streaming first
 			btnStopLogging_Click(null, null);
