@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 Imports SyreLix
 
 Public Class Form1

@@ -1,5 +1,3 @@
-Imports System.Configuration
-
 Namespace My
 
     <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(), _
