@@ -205,7 +205,7 @@ Public Class MainForm
     ''' <remarks></remarks>
     Private Sub mQsb_RegisterValueChanged(ByVal sender As Object, ByVal args As SyreLix.RegisterChangeEventArgs)
         'see if we got a value change for the count register
-        If (args.Register = 14) Then
+        If (args.Register = SyreLix.QSB.Register.REGISTER_ENCODER_COUNT) Then
 
             'we must invoke as the event will not come into this thread
             Me.BeginInvoke(New CountDelegate(AddressOf Me.UpdateCount), args.Value)
