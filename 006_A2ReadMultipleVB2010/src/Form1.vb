@@ -201,8 +201,8 @@ Public Class Form1
                     col = New ColumnHeader
                     ' Each device adds a column titled with the text of lvDevices' first column
                     ' header.
-                    col = lvDataLog.Columns.Add(lvDevices.Columns(0).Text)
-                    col.Width = lvDevices.Columns(0).Width
+                    col = lvDataLog.Columns.Add(lvDevices.Columns(COL_DEVICE).Text)
+                    col.Width = lvDevices.Columns(COL_DEVICE).Width
 
 
                 End If
@@ -251,11 +251,11 @@ Public Class Form1
                 ' example, a factor of "0.125" has its dot at index 1 and length 5, giving "F3",
                 ' so a count of 1000 shows as 125.000. Only a "." separator is recognised. A
                 ' factor with no dot, or one starting with ".", keeps "F0".
-                Dim locationFirstDot As Integer = lv.SubItems(3).Text.IndexOf(".")
+                Dim locationFirstDot As Integer = lv.SubItems(COL_SCALE_FACTOR).Text.IndexOf(".")
                 If locationFirstDot > 0 Then
-                    format = "F" & lv.SubItems(3).Text.Length - locationFirstDot - 1
+                    format = "F" & lv.SubItems(COL_SCALE_FACTOR).Text.Length - locationFirstDot - 1
                 End If
-                lv.SubItems(2).Text = (CDbl(lv.SubItems(3).Text) * CDbl(newMask.ToString)).ToString(format)  ' scale factor * count = scaled value
+                lv.SubItems(COL_SCALED_VALUE).Text = (CDbl(lv.SubItems(COL_SCALE_FACTOR).Text) * CDbl(newMask.ToString)).ToString(format)  ' scale factor * count = scaled value
 
                 If mLoggingData Then
                     LogData(timeStamp)
@@ -357,9 +357,9 @@ Public Class Form1
         ' Each list row updates the settings entry of its key, which RefreshA2List made, so the
         ' entries of devices not connected now are kept.
         For i As Integer = 0 To lvDevices.Items.Count - 1
-            Dim info As DeviceInfo = Me.DeviceSettings.GetDeviceInfo(lvDevices.Items(i).SubItems(0).Text)
-            info.Description = lvDevices.Items(i).SubItems(1).Text
-            info.ScaleFactor = CDbl(lvDevices.Items(i).SubItems(3).Text)
+            Dim info As DeviceInfo = Me.DeviceSettings.GetDeviceInfo(lvDevices.Items(i).SubItems(COL_DEVICE).Text)
+            info.Description = lvDevices.Items(i).SubItems(COL_DESCRIPTION).Text
+            info.ScaleFactor = CDbl(lvDevices.Items(i).SubItems(COL_SCALE_FACTOR).Text)
         Next
         Me.DeviceSettings.SelectedPorts = GetSelectedPorts()
         Me.DeviceSettings.DeviceLimitCount = nudDeviceLimit.Value
@@ -635,7 +635,7 @@ Public Class Form1
                 DataLine.Append("Record")
                 ' Write a column header for each device
                 For j = 0 To lvDevices.Items.Count - 1
-                    DataLine.Append(vbTab & lvDevices.Items(j).SubItems(1).Text & " Value")
+                    DataLine.Append(vbTab & lvDevices.Items(j).SubItems(COL_DESCRIPTION).Text & " Value")
                 Next j
                 DataLine.Append(vbTab & "TimeStamp" & vbTab & "TimeDifference")
                 logFile.WriteLine(DataLine.ToString)
