@@ -136,7 +136,7 @@ Public Class Form1
             chkAutoSave.Checked = Me.DeviceSettings.AutoSave
 
             ' Note: column is used when data is to be logged per value
-            Dim col As New ColumnHeader()
+            Dim col As ColumnHeader
             ' The "Record" first column matches the header written by SaveCollectedDataToFile and
             ' the test in btnReadLogFile_Click.
             col = lvDataLog.Columns.Add("Record")
@@ -198,7 +198,6 @@ Public Class Form1
                     mDeviceCount += 1
 
                     ' Note: column is used when data is to be logged per value
-                    col = New ColumnHeader
                     ' Each device adds a column titled with the text of lvDevices' first column
                     ' header.
                     col = lvDataLog.Columns.Add(lvDevices.Columns(COL_DEVICE).Text)
@@ -229,7 +228,7 @@ Public Class Form1
         ' Purpose: Called through the OnCountChange event to update the listview when data
         ' is received from the A2.
 
-        Dim format As String = New String("F0".ToCharArray)
+        Dim format As String = "F0"
         ' Widening to Long keeps the count unsigned, so a count above 2147483647 stays positive
         ' when it is scaled below.
         Dim newMask As Long = newCount And &HFFFFFFFF
@@ -255,7 +254,7 @@ Public Class Form1
                 If locationFirstDot > 0 Then
                     format = "F" & lv.SubItems(COL_SCALE_FACTOR).Text.Length - locationFirstDot - 1
                 End If
-                lv.SubItems(COL_SCALED_VALUE).Text = (CDbl(lv.SubItems(COL_SCALE_FACTOR).Text) * CDbl(newMask.ToString)).ToString(format)  ' scale factor * count = scaled value
+                lv.SubItems(COL_SCALED_VALUE).Text = (CDbl(lv.SubItems(COL_SCALE_FACTOR).Text) * newMask).ToString(format)  ' scale factor * count = scaled value
 
                 If mLoggingData Then
                     LogData(timeStamp)
@@ -738,8 +737,7 @@ Public Class Form1
         End If
     End Sub
     Private Function GetDeviceTypeFilter() As String()
-        Dim filter As String() = New String() {"A2"}
-        Return filter
+        Return New String() {"A2"}
     End Function
     Private Function GetDeviceList() As List(Of IDevice)
         Dim ret As New List(Of IDevice)
