@@ -231,7 +231,7 @@ Public Class Form1
         Dim format As String = "F0"
         ' Widening to Long keeps the count unsigned, so a count above 2147483647 stays positive
         ' when it is scaled below.
-        Dim newMask As Long = newCount And &HFFFFFFFF
+        Dim unsignedCount As Long = newCount And &HFFFFFFFF
 
         ' Get the encoder from the listview
         ' Scaled value is displayed in column 2
@@ -254,7 +254,7 @@ Public Class Form1
                 If locationFirstDot > 0 Then
                     format = "F" & lv.SubItems(COL_SCALE_FACTOR).Text.Length - locationFirstDot - 1
                 End If
-                lv.SubItems(COL_SCALED_VALUE).Text = (CDbl(lv.SubItems(COL_SCALE_FACTOR).Text) * newMask).ToString(format)  ' scale factor * count = scaled value
+                lv.SubItems(COL_SCALED_VALUE).Text = (CDbl(lv.SubItems(COL_SCALE_FACTOR).Text) * unsignedCount).ToString(format)  ' scale factor * count = scaled value
 
                 If mLoggingData Then
                     LogData(timeStamp)
@@ -374,8 +374,8 @@ Public Class Form1
 
         If e.Item IsNot Nothing Then
             mSelectedItem = e.Item
-            Dim tmpDevice As A2 = mSelectedItem.Tag
-            mDeviceInfo = Me.DeviceSettings.GetDeviceInfo(tmpDevice.Connection & "." & tmpDevice.Address.ToString)
+            Dim selectedA2 As A2 = mSelectedItem.Tag
+            mDeviceInfo = Me.DeviceSettings.GetDeviceInfo(selectedA2.Connection & "." & selectedA2.Address.ToString)
             If mDeviceInfo IsNot Nothing Then
                 mChangingSelectedItem = True
                 txtDescription.Text = mSelectedItem.SubItems(COL_DESCRIPTION).Text
@@ -402,12 +402,12 @@ Public Class Form1
     End Sub
     Private Sub nudScaledValue_ValueChanged(sender As Object, e As EventArgs) Handles nudScaledValue.ValueChanged
         If mSelectedItem IsNot Nothing And Not mChangingSelectedItem Then
-            Dim tmpDevice As A2 = mSelectedItem.Tag
+            Dim selectedA2 As A2 = mSelectedItem.Tag
             Try
                 ' The count is scaled value / scale factor. For example, 50 with a factor of 0.5
                 ' sets the count to 100. A zero factor raises DivideByZeroException, which is
                 ' caught here, and the row text below still changes.
-                tmpDevice.SetCount(nudScaledValue.Value / nudScaleFactor.Value)
+                selectedA2.SetCount(nudScaledValue.Value / nudScaleFactor.Value)
             Catch ex As Exception
                 Debug.Print("Caught exception setting count: " & ex.Message)
             End Try
@@ -435,8 +435,8 @@ Public Class Form1
         ' Reset the count value in the ListView and in the A2
         If mSelectedItem IsNot Nothing Then
             If mSelectedItem.Tag IsNot Nothing Then
-                Dim tmpDevice As A2 = mSelectedItem.Tag
-                tmpDevice.SetCount(0)
+                Dim selectedA2 As A2 = mSelectedItem.Tag
+                selectedA2.SetCount(0)
                 ' Setting the value fires nudScaledValue_ValueChanged, which updates the row. If
                 ' the value is already 0, no event fires and only the device is reset.
                 nudScaledValue.Value = 0
@@ -453,7 +453,7 @@ Public Class Form1
         Dim LineFromFile As String
         Dim StringArray() As String
         Dim LineOfReadData As ListViewItem = Nothing
-        Dim FirstLine As Boolean = False
+        Dim HeaderFound As Boolean = False
 
         ' Erase the datalog listview
         lvDataLog.Items.Clear()
@@ -476,7 +476,7 @@ Public Class Form1
                 ' Data rows load only when the first line starts with "Record". Any other file
                 ' shows no rows.
                 If LineFromFile.StartsWith("Record") Then
-                    FirstLine = True
+                    HeaderFound = True
                     StringArray = LineFromFile.Split(vbTab)
                     Dim index As Integer = 0
                     For Each tempText In StringArray
@@ -503,7 +503,7 @@ Public Class Form1
             LineFromFile = myFile.ReadLine()
 
             ' While there is something to process, continue
-            While FirstLine And LineFromFile IsNot Nothing And linesRead < maxLines
+            While HeaderFound And LineFromFile IsNot Nothing And linesRead < maxLines
 
                 ' Increment lines read
                 linesRead += 1
@@ -527,7 +527,7 @@ Public Class Form1
             End While
 
             ' Raise flag if header not found when expected
-            If FirstLine = False Then
+            If HeaderFound = False Then
                 Log("Error reading " & txtLogFileName.Text & ", invalid file format.")
             End If
 
@@ -548,20 +548,20 @@ Public Class Form1
     End Sub
     Private Sub btnSetLogFileName_Click(sender As Object, e As EventArgs) Handles btnSetLogFileName.Click
 
-        Dim fileOpenDlg As New SaveFileDialog
+        Dim fileSaveDlg As New SaveFileDialog
 
-        fileOpenDlg.Title = "Where do you want to save the log file?"
+        fileSaveDlg.Title = "Where do you want to save the log file?"
 
-        fileOpenDlg.InitialDirectory = Application.StartupPath
-        fileOpenDlg.Filter = EXCEL_FILE_FILTER
-        fileOpenDlg.RestoreDirectory = True
-        fileOpenDlg.FileName = IIf(txtLogFileName.Text.Length > 0, txtLogFileName.Text, "Logfile.txt")
-        fileOpenDlg.CheckFileExists = False
-        fileOpenDlg.CreatePrompt = False
-        fileOpenDlg.OverwritePrompt = False
+        fileSaveDlg.InitialDirectory = Application.StartupPath
+        fileSaveDlg.Filter = EXCEL_FILE_FILTER
+        fileSaveDlg.RestoreDirectory = True
+        fileSaveDlg.FileName = IIf(txtLogFileName.Text.Length > 0, txtLogFileName.Text, "Logfile.txt")
+        fileSaveDlg.CheckFileExists = False
+        fileSaveDlg.CreatePrompt = False
+        fileSaveDlg.OverwritePrompt = False
 
-        If fileOpenDlg.ShowDialog() = DialogResult.OK Then
-            txtLogFileName.Text = fileOpenDlg.FileName
+        If fileSaveDlg.ShowDialog() = DialogResult.OK Then
+            txtLogFileName.Text = fileSaveDlg.FileName
         End If
 
 
@@ -781,7 +781,7 @@ Public Class Form1
                 RemoveHandler lvPorts.ItemChecked, AddressOf lvPorts_ItemChecked
 
                 ' Get available serial ports
-                Dim devices As String() = DeviceManager.GetPortNames
+                Dim ports As String() = DeviceManager.GetPortNames
                 ' With reload True, the saved port list is kept. Otherwise the current checks are
                 ' captured here, which must happen before the items are cleared below.
                 If SelectedPorts Is Nothing Then SelectedPorts = String.Empty
@@ -789,8 +789,8 @@ Public Class Form1
 
                 lvPorts.Items.Clear()
                 Dim item As ListViewItem
-                For Each Device As String In devices
-                    item = lvPorts.Items.Add(Device)
+                For Each port As String In ports
+                    item = lvPorts.Items.Add(port)
                     item.Checked = (chkSelectAllPorts.CheckState = CheckState.Checked) Or SelectedPorts.Split(",").Contains(item.Text)
 
                 Next
@@ -807,12 +807,12 @@ Public Class Form1
     ''' </summary>
     Public Function GetSelectedPorts() As String
         Dim selected As New StringBuilder
-        For Each Device As ListViewItem In lvPorts.CheckedItems
+        For Each item As ListViewItem In lvPorts.CheckedItems
 
             If selected.Length = 0 Then
-                selected.Append(Device.Text)
+                selected.Append(item.Text)
             Else
-                selected.Append("," & Device.Text)
+                selected.Append("," & item.Text)
             End If
 
         Next
