@@ -20,7 +20,7 @@ Public Class Form1
     Private mUpdating As Integer
 
     Delegate Sub CountDelegate(ByVal args As RegisterChangeEventArgs)
-    Delegate Sub IODelegate(ByVal newCount As UInteger)
+    Delegate Sub IODelegate(ByVal input As UInteger)
 
     Public Sub New()
 
