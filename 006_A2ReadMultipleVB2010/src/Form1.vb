@@ -136,7 +136,7 @@ Public Class Form1
             chkAutoSave.Checked = Me.DeviceSettings.AutoSave
 
             ' Note: column is used when data is to be logged per value
-            Dim col As New ColumnHeader()
+            Dim col As ColumnHeader
             ' The "Record" first column matches the header written by SaveCollectedDataToFile and
             ' the test in btnReadLogFile_Click.
             col = lvDataLog.Columns.Add("Record")
@@ -198,11 +198,10 @@ Public Class Form1
                     mDeviceCount += 1
 
                     ' Note: column is used when data is to be logged per value
-                    col = New ColumnHeader
                     ' Each device adds a column titled with the text of lvDevices' first column
                     ' header.
-                    col = lvDataLog.Columns.Add(lvDevices.Columns(0).Text)
-                    col.Width = lvDevices.Columns(0).Width
+                    col = lvDataLog.Columns.Add(lvDevices.Columns(COL_DEVICE).Text)
+                    col.Width = lvDevices.Columns(COL_DEVICE).Width
 
 
                 End If
@@ -229,10 +228,10 @@ Public Class Form1
         ' Purpose: Called through the OnCountChange event to update the listview when data
         ' is received from the A2.
 
-        Dim format As String = New String("F0".ToCharArray)
+        Dim format As String = "F0"
         ' Widening to Long keeps the count unsigned, so a count above 2147483647 stays positive
         ' when it is scaled below.
-        Dim newMask As Long = newCount And &HFFFFFFFF
+        Dim unsignedCount As Long = newCount And &HFFFFFFFF
 
         ' Get the encoder from the listview
         ' Scaled value is displayed in column 2
@@ -251,11 +250,11 @@ Public Class Form1
                 ' example, a factor of "0.125" has its dot at index 1 and length 5, giving "F3",
                 ' so a count of 1000 shows as 125.000. Only a "." separator is recognised. A
                 ' factor with no dot, or one starting with ".", keeps "F0".
-                Dim locationFirstDot As Integer = lv.SubItems(3).Text.IndexOf(".")
+                Dim locationFirstDot As Integer = lv.SubItems(COL_SCALE_FACTOR).Text.IndexOf(".")
                 If locationFirstDot > 0 Then
-                    format = "F" & lv.SubItems(3).Text.Length - locationFirstDot - 1
+                    format = "F" & lv.SubItems(COL_SCALE_FACTOR).Text.Length - locationFirstDot - 1
                 End If
-                lv.SubItems(2).Text = (CDbl(lv.SubItems(3).Text) * CDbl(newMask.ToString)).ToString(format)  ' scale factor * count = scaled value
+                lv.SubItems(COL_SCALED_VALUE).Text = (CDbl(lv.SubItems(COL_SCALE_FACTOR).Text) * unsignedCount).ToString(format)  ' scale factor * count = scaled value
 
                 If mLoggingData Then
                     LogData(timeStamp)
@@ -357,9 +356,9 @@ Public Class Form1
         ' Each list row updates the settings entry of its key, which RefreshA2List made, so the
         ' entries of devices not connected now are kept.
         For i As Integer = 0 To lvDevices.Items.Count - 1
-            Dim info As DeviceInfo = Me.DeviceSettings.GetDeviceInfo(lvDevices.Items(i).SubItems(0).Text)
-            info.Description = lvDevices.Items(i).SubItems(1).Text
-            info.ScaleFactor = CDbl(lvDevices.Items(i).SubItems(3).Text)
+            Dim info As DeviceInfo = Me.DeviceSettings.GetDeviceInfo(lvDevices.Items(i).SubItems(COL_DEVICE).Text)
+            info.Description = lvDevices.Items(i).SubItems(COL_DESCRIPTION).Text
+            info.ScaleFactor = CDbl(lvDevices.Items(i).SubItems(COL_SCALE_FACTOR).Text)
         Next
         Me.DeviceSettings.SelectedPorts = GetSelectedPorts()
         Me.DeviceSettings.DeviceLimitCount = nudDeviceLimit.Value
@@ -375,8 +374,8 @@ Public Class Form1
 
         If e.Item IsNot Nothing Then
             mSelectedItem = e.Item
-            Dim tmpDevice As A2 = mSelectedItem.Tag
-            mDeviceInfo = Me.DeviceSettings.GetDeviceInfo(tmpDevice.Connection & "." & tmpDevice.Address.ToString)
+            Dim selectedA2 As A2 = mSelectedItem.Tag
+            mDeviceInfo = Me.DeviceSettings.GetDeviceInfo(selectedA2.Connection & "." & selectedA2.Address.ToString)
             If mDeviceInfo IsNot Nothing Then
                 mChangingSelectedItem = True
                 txtDescription.Text = mSelectedItem.SubItems(COL_DESCRIPTION).Text
@@ -403,12 +402,12 @@ Public Class Form1
     End Sub
     Private Sub nudScaledValue_ValueChanged(sender As Object, e As EventArgs) Handles nudScaledValue.ValueChanged
         If mSelectedItem IsNot Nothing And Not mChangingSelectedItem Then
-            Dim tmpDevice As A2 = mSelectedItem.Tag
+            Dim selectedA2 As A2 = mSelectedItem.Tag
             Try
                 ' The count is scaled value / scale factor. For example, 50 with a factor of 0.5
                 ' sets the count to 100. A zero factor raises DivideByZeroException, which is
                 ' caught here, and the row text below still changes.
-                tmpDevice.SetCount(nudScaledValue.Value / nudScaleFactor.Value)
+                selectedA2.SetCount(nudScaledValue.Value / nudScaleFactor.Value)
             Catch ex As Exception
                 Debug.Print("Caught exception setting count: " & ex.Message)
             End Try
@@ -436,8 +435,8 @@ Public Class Form1
         ' Reset the count value in the ListView and in the A2
         If mSelectedItem IsNot Nothing Then
             If mSelectedItem.Tag IsNot Nothing Then
-                Dim tmpDevice As A2 = mSelectedItem.Tag
-                tmpDevice.SetCount(0)
+                Dim selectedA2 As A2 = mSelectedItem.Tag
+                selectedA2.SetCount(0)
                 ' Setting the value fires nudScaledValue_ValueChanged, which updates the row. If
                 ' the value is already 0, no event fires and only the device is reset.
                 nudScaledValue.Value = 0
@@ -454,7 +453,7 @@ Public Class Form1
         Dim LineFromFile As String
         Dim StringArray() As String
         Dim LineOfReadData As ListViewItem = Nothing
-        Dim FirstLine As Boolean = False
+        Dim HeaderFound As Boolean = False
 
         ' Erase the datalog listview
         lvDataLog.Items.Clear()
@@ -477,7 +476,7 @@ Public Class Form1
                 ' Data rows load only when the first line starts with "Record". Any other file
                 ' shows no rows.
                 If LineFromFile.StartsWith("Record") Then
-                    FirstLine = True
+                    HeaderFound = True
                     StringArray = LineFromFile.Split(vbTab)
                     Dim index As Integer = 0
                     For Each tempText In StringArray
@@ -504,7 +503,7 @@ Public Class Form1
             LineFromFile = myFile.ReadLine()
 
             ' While there is something to process, continue
-            While FirstLine And LineFromFile IsNot Nothing And linesRead < maxLines
+            While HeaderFound And LineFromFile IsNot Nothing And linesRead < maxLines
 
                 ' Increment lines read
                 linesRead += 1
@@ -528,7 +527,7 @@ Public Class Form1
             End While
 
             ' Raise flag if header not found when expected
-            If FirstLine = False Then
+            If HeaderFound = False Then
                 Log("Error reading " & txtLogFileName.Text & ", invalid file format.")
             End If
 
@@ -549,20 +548,20 @@ Public Class Form1
     End Sub
     Private Sub btnSetLogFileName_Click(sender As Object, e As EventArgs) Handles btnSetLogFileName.Click
 
-        Dim fileOpenDlg As New SaveFileDialog
+        Dim fileSaveDlg As New SaveFileDialog
 
-        fileOpenDlg.Title = "Where do you want to save the log file?"
+        fileSaveDlg.Title = "Where do you want to save the log file?"
 
-        fileOpenDlg.InitialDirectory = Application.StartupPath
-        fileOpenDlg.Filter = EXCEL_FILE_FILTER
-        fileOpenDlg.RestoreDirectory = True
-        fileOpenDlg.FileName = IIf(txtLogFileName.Text.Length > 0, txtLogFileName.Text, "Logfile.txt")
-        fileOpenDlg.CheckFileExists = False
-        fileOpenDlg.CreatePrompt = False
-        fileOpenDlg.OverwritePrompt = False
+        fileSaveDlg.InitialDirectory = Application.StartupPath
+        fileSaveDlg.Filter = EXCEL_FILE_FILTER
+        fileSaveDlg.RestoreDirectory = True
+        fileSaveDlg.FileName = IIf(txtLogFileName.Text.Length > 0, txtLogFileName.Text, "Logfile.txt")
+        fileSaveDlg.CheckFileExists = False
+        fileSaveDlg.CreatePrompt = False
+        fileSaveDlg.OverwritePrompt = False
 
-        If fileOpenDlg.ShowDialog() = DialogResult.OK Then
-            txtLogFileName.Text = fileOpenDlg.FileName
+        If fileSaveDlg.ShowDialog() = DialogResult.OK Then
+            txtLogFileName.Text = fileSaveDlg.FileName
         End If
 
 
@@ -635,7 +634,7 @@ Public Class Form1
                 DataLine.Append("Record")
                 ' Write a column header for each device
                 For j = 0 To lvDevices.Items.Count - 1
-                    DataLine.Append(vbTab & lvDevices.Items(j).SubItems(1).Text & " Value")
+                    DataLine.Append(vbTab & lvDevices.Items(j).SubItems(COL_DESCRIPTION).Text & " Value")
                 Next j
                 DataLine.Append(vbTab & "TimeStamp" & vbTab & "TimeDifference")
                 logFile.WriteLine(DataLine.ToString)
@@ -738,8 +737,7 @@ Public Class Form1
         End If
     End Sub
     Private Function GetDeviceTypeFilter() As String()
-        Dim filter As String() = New String() {"A2"}
-        Return filter
+        Return New String() {"A2"}
     End Function
     Private Function GetDeviceList() As List(Of IDevice)
         Dim ret As New List(Of IDevice)
@@ -783,7 +781,7 @@ Public Class Form1
                 RemoveHandler lvPorts.ItemChecked, AddressOf lvPorts_ItemChecked
 
                 ' Get available serial ports
-                Dim devices As String() = DeviceManager.GetPortNames
+                Dim ports As String() = DeviceManager.GetPortNames
                 ' With reload True, the saved port list is kept. Otherwise the current checks are
                 ' captured here, which must happen before the items are cleared below.
                 If SelectedPorts Is Nothing Then SelectedPorts = String.Empty
@@ -791,8 +789,8 @@ Public Class Form1
 
                 lvPorts.Items.Clear()
                 Dim item As ListViewItem
-                For Each Device As String In devices
-                    item = lvPorts.Items.Add(Device)
+                For Each port As String In ports
+                    item = lvPorts.Items.Add(port)
                     item.Checked = (chkSelectAllPorts.CheckState = CheckState.Checked) Or SelectedPorts.Split(",").Contains(item.Text)
 
                 Next
@@ -809,12 +807,12 @@ Public Class Form1
     ''' </summary>
     Public Function GetSelectedPorts() As String
         Dim selected As New StringBuilder
-        For Each Device As ListViewItem In lvPorts.CheckedItems
+        For Each item As ListViewItem In lvPorts.CheckedItems
 
             If selected.Length = 0 Then
-                selected.Append(Device.Text)
+                selected.Append(item.Text)
             Else
-                selected.Append("," & Device.Text)
+                selected.Append("," & item.Text)
             End If
 
         Next
