@@ -1,4 +1,4 @@
-// Stand-in for an SEI bus carrying several A2 encoders, as SEIBus and A2 (003_SyreLix/src/SEIBus.cs, A2.cs) speak to it:
+// Stand-in for an SEI bus carrying several A2 encoders, as SEIBus and A2 (SyreLix/SEIBus.cs, A2.cs) speak to it:
 // each A2 at its address keeps a count that moves on its own and answers the frames addressed to it (protocol in SEIBus.cs).
 // Options: --a2=3,7,15 (addresses), --step=1 (the n-th A2 moves n*step counts per tick), --tick=200 (ms),
 // --serial=N (serial number of the A2 at address 0; default 1000 + 100 * the number of the first COMn link).

@@ -1,4 +1,4 @@
-// Stand-in for T7 inclinometers on one serial line, as SyreLix.T7 speaks to them (protocol in 014_SyreLix/src/T7.cs):
+// Stand-in for T7 inclinometers on one serial line, as SyreLix.T7 speaks to them (protocol in SyreLix/T7.cs):
 // each T7 has its own address, serial number, product type, firmware text and speed, answers only frames to its address
 // sent at its speed, and takes frames to address 126 without answering. The settings command changes its protocol and
 // speed. Options: --t7=ADDRESS:SERIAL:TYPE:FIRMWARE:SPEED[,...] (default 1:4392:T7-SSI:9.13:9600,2:4393:T7-SSI:9.13:9600).
